@@ -318,6 +318,15 @@ namespace ACAMNESTLib
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(5001)]
         public virtual extern void Refresh();
+        
+        [System.Runtime.InteropServices.DispIdAttribute(1)]
+        public virtual extern NestSheets Sheets
+        {
+            [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+            [System.Runtime.InteropServices.DispIdAttribute(1)]
+            [return: System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.Interface)]
+            get;
+        }
     }
     
     /// <summary>

@@ -15,5 +15,10 @@ namespace ACAMNESTLib
         void Init([In, MarshalAs(UnmanagedType.IDispatch)] object Drawing, [In, MarshalAs(UnmanagedType.Interface)] Nesting nptr);
         [DispId(0x1389)]
         void Refresh();
+        /// <summary>
+        /// The sheets of the drawing's nest, in nest order.
+        /// </summary>
+        [DispId(1)]
+        NestSheets Sheets { [return: MarshalAs(UnmanagedType.Interface)] [DispId(1)] get; }
     }
 }

@@ -98,6 +98,32 @@ namespace ACAMNESTLib
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		public virtual extern void SavePreviewImage([In][MarshalAs(UnmanagedType.BStr)] string FileName, [In] int Width, [In] int Height, [In] int Flags);
 
+		/// <summary>
+		/// DispId: 1
+		/// Member of ACAMNEST.NestSheet
+		/// </summary>
+		[DispId(1)]
+		public virtual extern string Name
+		{
+			[DispId(1)]
+			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+			[return: MarshalAs(UnmanagedType.BStr)]
+			get;
+		}
+
+		/// <summary>
+		/// DispId: 2
+		/// Member of ACAMNEST.NestSheet
+		/// </summary>
+		[DispId(2)]
+		public virtual extern object Path
+		{
+			[DispId(2)]
+			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+			[return: MarshalAs(UnmanagedType.IDispatch)]
+			get;
+		}
+
 
 	}
 

@@ -35,5 +35,12 @@ namespace ACAMNESTLib
         void NotifyComplete([In, MarshalAs(UnmanagedType.IDispatch)] object pPaths);
         [DispId(20)]
         void SavePreviewImage([In, MarshalAs(UnmanagedType.BStr)] string FileName, [In] int Width, [In] int Height, [In] int Flags);
+        [DispId(1)]
+        string Name { [return: MarshalAs(UnmanagedType.BStr)] [DispId(1)] get; }
+        /// <summary>
+        /// The sheet's outline in the drawing, a path of the application crossing as IDispatch.
+        /// </summary>
+        [DispId(2)]
+        object Path { [return: MarshalAs(UnmanagedType.IDispatch)] [DispId(2)] get; }
     }
 }

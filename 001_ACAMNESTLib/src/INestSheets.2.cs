@@ -65,6 +65,18 @@ namespace ACAMNESTLib
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		public virtual extern void InitRemoved([In] int Data, [In][MarshalAs(UnmanagedType.IDispatch)] object Drawing);
 
+		/// <summary>
+		/// DispId: 1
+		/// Member of ACAMNEST.NestSheets
+		/// </summary>
+		[DispId(1)]
+		public virtual extern int Count
+		{
+			[DispId(1)]
+			[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+			get;
+		}
+
 
 	}
 }

@@ -28,5 +28,7 @@ namespace ACAMNESTLib
         void SaveInfo([In, MarshalAs(UnmanagedType.BStr)] string FileName);
         [DispId(3), TypeLibFunc((short) 1)]
         void InitRemoved([In] int Data, [In, MarshalAs(UnmanagedType.IDispatch)] object Drawing);
+        [DispId(1)]
+        int Count { [DispId(1)] get; }
     }
 }

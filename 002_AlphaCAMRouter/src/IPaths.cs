@@ -118,5 +118,7 @@ namespace AlphaCAMRouter
         [DispId(30), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.Interface)]
         AlphaCAMRouter.Paths ExtractSelected([In] bool Deselect);
+        [DispId(0x1f)]
+        int Count { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x1f)] get; }
     }
 }

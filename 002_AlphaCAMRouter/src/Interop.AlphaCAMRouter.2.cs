@@ -148,7 +148,12 @@ namespace AlphaCAMRouter
        acamRED = 12,
        acamMAGENTA = 13,
        acamYELLOW = 14,
-       acamWHITE = 15
+       acamWHITE = 15,
+       acamLIGHTRED = 12,
+       acamColorLightGreen = 10,
+       LIGHTRED = 12,
+       YELLOW = 14,
+       BROWN = 6
     }
 
     /// <summary>

@@ -117,5 +117,7 @@ namespace AlphaCAMRouter
         [MethodImpl(MethodImplOptions.InternalCall), DispId(30)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern Paths ExtractSelected([In] bool Deselect);
+        [DispId(0x1f)]
+        public virtual extern int Count { [MethodImpl(MethodImplOptions.InternalCall), DispId(0x1f)] get; }
     }
 }

@@ -52,5 +52,41 @@ namespace AlphaCAMRouter {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(36)]
         public virtual extern void SetReferencePoint([In()] double X, [In()] double Y, [In()] double Z);
+        
+        [DispId(1)]
+        public virtual extern double MinX {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            [DispId(1)]
+            get;
+        }
+        
+        [DispId(2)]
+        public virtual extern double MinY {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            [DispId(2)]
+            get;
+        }
+        
+        [DispId(3)]
+        public virtual extern double MaxX {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            [DispId(3)]
+            get;
+        }
+        
+        [DispId(4)]
+        public virtual extern double MaxY {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            [DispId(4)]
+            get;
+        }
+        
+        [DispId(32)]
+        public virtual extern SolidPart GeometrySolidPart {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            [DispId(32)]
+            [return: MarshalAs(UnmanagedType.Interface)]
+            get;
+        }
     }
 }

@@ -34,5 +34,12 @@ namespace AlphaCAMRouter {
         [DispId(0)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern Workpiece Item([In()] int Index);
+        
+        [DispId(1)]
+        public virtual extern int Count {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            [DispId(1)]
+            get;
+        }
     }
 }
