@@ -17,7 +17,7 @@ Namespace AlphaCam.Nesting
         End Function
 
         Public Sub RunPathGeneration()
-            CType(routerApp, IAlphaCamApp).New()
+            CType(routerApp, IAlphaCamApp).[New]()
             Call DrawingUpdateController.SuspendScreenUpdates(routerApp)
             Dim outerPaths As Paths = Nothing
             Dim cornerHolePaths As Paths = Nothing

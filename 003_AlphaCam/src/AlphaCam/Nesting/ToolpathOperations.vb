@@ -238,7 +238,7 @@ Module ToolpathOperations
         End If
         ' Imported paths are fetched only once per session and reused afterwards.
         If Not session.IsPrepared Then
-            session.WorkPaths = DrawingImporter.GetImportedPaths(session.Profile)
+            session.WorkPaths = DrawingImporter.CommitImportSession(session.Profile)
             session.IsPrepared = True
         End If
         currentSession = session

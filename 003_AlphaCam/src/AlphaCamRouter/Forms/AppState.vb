@@ -16,6 +16,7 @@ Namespace AlphaCamRouter.Forms
         Public Shared SelectedIds As New List(Of Integer)
         Public Shared Values As New List(Of Double)
         Public Shared Weights As New List(Of Double)
+        Public Shared Widths As New List(Of Double)
         Public Shared Sheets As New List(Of Sheet)
 
         ''' <summary>
@@ -27,7 +28,7 @@ Namespace AlphaCamRouter.Forms
         Public Shared ReadOnly LogFile As String = IO.Path.Combine(DataFolder, Global.App.Strings.StringTable.GetString24())
         Public Shared ReadOnly TempFile As String = IO.Path.Combine(DataFolder, Global.App.Strings.StringTable.GetString25())
 
-        Public Shared Log As New Text.StringBuilder
+        Public Shared Log As New System.Text.StringBuilder
         Public Shared IsRunning As Boolean = False
         Public Shared FileNames As New List(Of String)
         ''' <summary>

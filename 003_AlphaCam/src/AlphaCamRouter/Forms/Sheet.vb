@@ -20,6 +20,90 @@ Namespace AlphaCamRouter.Forms
         Public Property PartHeight As Double
 
         ''' <summary>
+        ''' Accessor pairs over the properties above, for callers that set and read a sheet field by
+        ''' field.
+        ''' </summary>
+        Public Sub SetName(value As String)
+            Name = value
+        End Sub
+
+        Public Function GetName() As String
+            Return Name
+        End Function
+
+        Public Sub SetCode(value As String)
+            Code = value
+        End Sub
+
+        Public Function GetCode() As String
+            Return Code
+        End Function
+
+        Public Sub SetWidth(value As Double)
+            Width = value
+        End Sub
+
+        Public Function GetWidth() As Double
+            Return Width
+        End Function
+
+        Public Sub SetHeight(value As Double)
+            Height = value
+        End Sub
+
+        Public Function GetHeight() As Double
+            Return Height
+        End Function
+
+        Public Sub SetCount(value As Integer)
+            Count = value
+        End Sub
+
+        Public Function GetCount() As Integer
+            Return Count
+        End Function
+
+        Public Sub SetClamped(value As Boolean)
+            Clamped = value
+        End Sub
+
+        Public Function GetClamped() As Boolean
+            Return Clamped
+        End Function
+
+        Public Sub SetOffsetX(value As Double)
+            OffsetX = value
+        End Sub
+
+        Public Function GetOffsetX() As Double
+            Return OffsetX
+        End Function
+
+        Public Sub SetOffsetY(value As Double)
+            OffsetY = value
+        End Sub
+
+        Public Function GetOffsetY() As Double
+            Return OffsetY
+        End Function
+
+        Public Sub SetPartWidth(value As Double)
+            PartWidth = value
+        End Sub
+
+        Public Function GetPartWidth() As Double
+            Return PartWidth
+        End Function
+
+        Public Sub SetPartHeight(value As Double)
+            PartHeight = value
+        End Sub
+
+        Public Function GetPartHeight() As Double
+            Return PartHeight
+        End Function
+
+        ''' <summary>
         ''' Copies every property into a new Sheet, so changes to the copy leave the original
         ''' untouched. The constructor's default Name and Code are then overwritten.
         ''' </summary>
