@@ -478,7 +478,7 @@ Partial Public Class MainForm
 
         ElseIf GetMainTabs.SelectedTab Is GetHelpTab Then
 
-            GetHelpViewer.ShowHelp()
+            GetHelpViewer.StartInitialization()
         End If
     End Sub
 
@@ -605,7 +605,7 @@ Partial Public Class MainForm
 
     Private Sub LoadFileList()
 
-        Dim folder As String = Path.Combine(_appDirectory, StringTable.GetString807)
+        Dim folder As String = IO.Path.Combine(_appDirectory, StringTable.GetString807)
 
         ' When the folder does not exist, the list is left empty.
         CustomerSelector.Items.Clear()
@@ -700,7 +700,7 @@ Partial Public Class MainForm
 
         If String.IsNullOrWhiteSpace(fileName) Then Return StringTable.GetString8
 
-        Return Path.Combine(_importOptions.Folder, fileName)
+        Return IO.Path.Combine(_importOptions.Folder, fileName)
 
     End Function
 

@@ -20,7 +20,7 @@ Partial Public Class MainForm
             }
 
             For Each anahtar As String In zorunluKontrolListesi
-                Dim txtKontrol = ControlSearch.FindControl(Of TextBox)(Me, anahtar)
+                Dim txtKontrol = ControlFinder.FindControl(Of TextBox)(Me, anahtar)
                 ' Missing or hidden text boxes are skipped, so a field only counts as required
                 ' while it is on screen.
                 If txtKontrol IsNot Nothing AndAlso txtKontrol.Visible Then
@@ -114,7 +114,7 @@ Partial Public Class MainForm
 
             ' The parameter grid is found by name. If it is absent, the whole parameter table
             ' check is skipped.
-            Dim Dgv As DataGridView = ControlSearch.FindControl(Of DataGridView)(Me, StringTable.GetString867())
+            Dim Dgv As DataGridView = ControlFinder.FindControl(Of DataGridView)(Me, StringTable.GetString867())
             If Dgv IsNot Nothing Then
                 For Each satir As DataGridViewRow In Dgv.Rows
                     ' The new-row placeholder and rows with an empty name cell are never

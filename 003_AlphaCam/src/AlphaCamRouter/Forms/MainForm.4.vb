@@ -272,7 +272,7 @@ Partial Public Class MainForm
         If String.IsNullOrWhiteSpace(SourceFilePath) Then
             _pathTextBox.Text = StringTable.GetString1139()
         Else
-            _pathTextBox.Text = Path.GetFileName(SourceFilePath)
+            _pathTextBox.Text = IO.Path.GetFileName(SourceFilePath)
         End If
     End Sub
 
@@ -317,8 +317,8 @@ Partial Public Class MainForm
             ' The dialog opens at the current file only when it still exists; otherwise it keeps
             ' its own default folder.
             If Not String.IsNullOrWhiteSpace(SourceFilePath) AndAlso File.Exists(SourceFilePath) Then
-                dialog.InitialDirectory = Path.GetDirectoryName(SourceFilePath)
-                dialog.FileName = Path.GetFileName(SourceFilePath)
+                dialog.InitialDirectory = IO.Path.GetDirectoryName(SourceFilePath)
+                dialog.FileName = IO.Path.GetFileName(SourceFilePath)
             End If
             If dialog.ShowDialog(Me) = DialogResult.OK Then
                 SourceFilePath = dialog.FileName
@@ -496,8 +496,8 @@ Partial Public Class MainForm
             dialog.Multiselect = False
             Dim currentPath As String = Convert.ToString(ParameterGrid.Rows(e.RowIndex).Cells(1).Value)
             If Not String.IsNullOrWhiteSpace(currentPath) AndAlso File.Exists(currentPath) Then
-                dialog.InitialDirectory = Path.GetDirectoryName(currentPath)
-                dialog.FileName = Path.GetFileName(currentPath)
+                dialog.InitialDirectory = IO.Path.GetDirectoryName(currentPath)
+                dialog.FileName = IO.Path.GetFileName(currentPath)
             End If
             If dialog.ShowDialog(Me) = DialogResult.OK Then
                 ' The chosen path is written into the row's second cell; the stored source path is

@@ -10,7 +10,7 @@ Partial Public Class MainForm
         Try
             ' Any exception below lands in the single catch. If it happens after the Items.Clear
             ' calls, the combos stay empty or partly filled.
-            Dim licomdatPath As String = Path.Combine(_alphaCamApp.LicomdatPath, StringTable.GetString1146())
+            Dim licomdatPath As String = IO.Path.Combine(_alphaCamApp.LicomdatPath, StringTable.GetString1146())
 
             ' licomDat klasörü var mı kontrol et
             If Not Directory.Exists(licomdatPath) Then
@@ -24,7 +24,7 @@ Partial Public Class MainForm
             AppState.Aliases.Clear() ' Önceki kayıtları temizle
 
             For Each sDosya As String In Directory.GetFiles(licomdatPath, StringTable.GetString1147())
-                Dim name As String = Path.GetFileNameWithoutExtension(sDosya)
+                Dim name As String = IO.Path.GetFileNameWithoutExtension(sDosya)
                 list.Add(name)
                 ' The first file found wins for a name, so a top-level file shadows a subfolder
                 ' file with the same name. The list itself may still show the name twice.
@@ -34,13 +34,13 @@ Partial Public Class MainForm
             Next
             ' Alt klasörlerde de ara
             For Each sAltKlasor As String In Directory.GetDirectories(licomdatPath)
-                Dim sAltKlasorAdi As String = Path.GetFileName(sAltKlasor)
+                Dim sAltKlasorAdi As String = IO.Path.GetFileName(sAltKlasor)
                 ' This folder heading is added to the list but never to Aliases, so picking it
                 ' resolves to no file.
                 list.Add(StringTable.GetString1148() & sAltKlasorAdi.ToUpper() & StringTable.GetString1149()) ' Klasör adını ekle
 
                 For Each sDosya As String In Directory.GetFiles(sAltKlasor, StringTable.GetString1147(), SearchOption.AllDirectories)
-                    Dim name As String = Path.GetFileNameWithoutExtension(sDosya)
+                    Dim name As String = IO.Path.GetFileNameWithoutExtension(sDosya)
                     list.Add(name)
                     If Not AppState.Aliases.ContainsKey(name) Then
                         AppState.Aliases.Add(name, sDosya) ' Dosya yolunu sakla
@@ -539,7 +539,7 @@ Partial Public Class MainForm
     Private Sub OnLaunchClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The backup is restored before the lists are reloaded, so the lists reflect the restored
         ' files.
-        BackupManager.RestoreBackup(ConfigInstaller.JobStore.BackupName)
+        BackupManager.RestoreBackup(JobStore.BackupName)
 
         LoadFileList()
 
@@ -550,11 +550,11 @@ Partial Public Class MainForm
 
     End Sub
 
-    Public Property Document As ConfigInstaller.RowReader.CutOptimizer
+    Public Property Document As RowReader.CutOptimizer
         Get
             Return _importOptions
         End Get
-        Set(ByVal value As ConfigInstaller.RowReader.CutOptimizer)
+        Set(ByVal value As RowReader.CutOptimizer)
             _importOptions = value
         End Set
     End Property
@@ -640,7 +640,7 @@ Partial Public Class MainForm
                         LogQueue.WriteLogEntry(StringTable.GetString242(), StringTable.GetString1174(), False)
                         AppState.RouterApp = Nothing
                         _alphaCamApp = Nothing
-                        KillProcessesByName()
+                        UpdateManager.CloseAlphaCamProcesses()
                         Application.Exit()
                     Else
                         ResetMonitorState()

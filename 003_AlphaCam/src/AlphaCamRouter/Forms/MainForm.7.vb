@@ -20,7 +20,7 @@ Namespace AlphaCamRouter.Forms
         Public WithEvents WaveCheck As CheckBox
 
         ''' <summary>
-        ''' Pairs BeginProgress, called when the scope is built, with EndProgress on Dispose.
+        ''' Pairs StartProgress, called when the scope is built, with EndProgress on Dispose.
         ''' Wrapped in a Using block, progress therefore ends even when the work throws.
         ''' </summary>
         Private NotInheritable Class ProgressScope
@@ -31,7 +31,7 @@ Namespace AlphaCamRouter.Forms
 
             Public Sub New(owner As MainForm)
                 Me._owner = owner
-                Me._owner.BeginProgress()
+                Me._owner.StartProgress()
             End Sub
 
             Public Sub Dispose() Implements IDisposable.Dispose
