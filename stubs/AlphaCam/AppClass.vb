@@ -15,7 +15,8 @@ Namespace AlphaCAMRouter
         Public CurrentTool As ToolItem
         Public ReadOnly NestingObject As NestingHost
         Private ReadOnly _frame As New FrameItem()
-        Private ReadOnly _home As String = IO.Path.GetDirectoryName(GetType(AppClass).Assembly.Location)
+        ' The folder the assembly was loaded from (CodeBase), also when the runner runs a shadow copy.
+        Private ReadOnly _home As String = IO.Path.GetDirectoryName(New Uri(GetType(AppClass).Assembly.CodeBase).LocalPath)
 
         Public Sub New()
             Doc = New DrawingDoc(Me)
@@ -55,9 +56,9 @@ Namespace AlphaCAMRouter
             End Get
         End Property
 
-        ''' <summary>Starts a new, empty active drawing.</summary>
+        ''' <summary>Starts a new, empty active drawing: the one drawing object is emptied.</summary>
         Public Sub NewDrawing() Implements IAlphaCamApp.New
-            Doc = New DrawingDoc(Me)
+            Doc.Clear()
         End Sub
 
         ''' <summary>Opens a DXF (or drawing) file: as the new active drawing, or into the active one.</summary>

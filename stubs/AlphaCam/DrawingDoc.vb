@@ -21,6 +21,20 @@ Namespace AlphaCamHost
             Me.Host = host
         End Sub
 
+        ''' <summary>Empties the drawing, as a new drawing starts: the host keeps one active drawing.</summary>
+        Public Sub Clear()
+            Geos.Clear()
+            Tools.Clear()
+            LayerItems.Clear()
+            Splines.Clear()
+            MaterialItems.Clear()
+            MaterialItems.Add(New MaterialItem With {.Name = "MDF"})
+            CurrentLayer = Nothing
+            FileName = Nothing
+            Nest = Nothing
+            ScreenUpdating = True
+        End Sub
+
         ''' <summary>Puts a path into the drawing: tool paths and geometries are kept apart.</summary>
         Public Sub AddPath(p As PathItem)
             p.Owner = Me
