@@ -20,7 +20,7 @@ Public Class ModelRoutineTests
     ''' </summary>
     Friend Shared Function RunModel(model As String, rows As String()(), Optional params As String() = Nothing, Optional handle As Boolean = False, Optional source As String = Nothing) As (Main As Cam.Drawing, Bottom As Cam.Drawing)
         Dim form = ProgramHost.Form
-        Dim added As New List(Of DataGridViewRow)
+        Dim added As New List(Of DataGridViewRow), kept As New Dictionary(Of DataGridViewRow, Object)
         ProgramHost.OnUi(Sub()
                              form.ModelSelector.Text = model
                              form.SourceFilePath = If(source, StringTable.GetString8())
@@ -32,7 +32,9 @@ Public Class ModelRoutineTests
                              Next
                              form.GetSizingGrid.Rows(0).SetValues(True, StringTable.GetString256(), "Freze_10", StringTable.GetString1159(), Contour, "0", "3000", "18", "1")
                              For i = 0 To If(params Is Nothing, -1, params.Length - 1) Step 2
-                                 added.Add(form.ParameterGrid.Rows(form.ParameterGrid.Rows.Add(params(i), params(i + 1))))
+                                 Dim key = params(i)
+                                 Dim row = form.ParameterGrid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) key.Equals(r.Cells(0).Value))
+                                 If row Is Nothing Then added.Add(form.ParameterGrid.Rows(form.ParameterGrid.Rows.Add(key, params(i + 1)))) Else kept.Add(row, row.Cells(1).Value) : row.Cells(1).Value = params(i + 1)
                              Next
                              form.BottomSurface.Checked = True
                              form.HingeSelector.Text = StringTable.GetString53() : form.HingeCount.Text = "3"
@@ -49,6 +51,9 @@ Public Class ModelRoutineTests
                                  form.ProcessJob(TitleNormalizer.ExpandShortCode(form.ModelSelector.Text))
                              Finally
                                  added.ForEach(Sub(r) form.ParameterGrid.Rows.Remove(r))
+                                 For Each pair In kept
+                                     pair.Key.Cells(1).Value = pair.Value
+                                 Next
                              End Try
                          End Sub)
         Dim mainFile = IO.Path.Combine(AppState.DataFolder, model & StringTable.GetString281())
