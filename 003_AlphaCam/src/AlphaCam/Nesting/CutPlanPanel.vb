@@ -77,8 +77,9 @@ Public Class CutPlanPanel
 
     ''' <summary>
     ''' Replaces AppState.Sheets with one sheet per picked plate, built by Board.ToPiece with the
-    ''' plate's count (a count that is not a number, or below 0, counts as 0). Returns False when no
-    ''' plate is picked; the message then appears only while the panel is on screen.
+    ''' plate's count (a count that is not a number, or below 0, counts as 0). Returns False when
+    ''' plates are listed but none is picked; the message then appears only while the panel is on
+    ''' screen. With no plate at all the nesting uses the form's plate size.
     ''' </summary>
     Public Function PublishParts() As Boolean
         If Not _loaded Then ReloadAll()
@@ -95,7 +96,7 @@ Public Class CutPlanPanel
         AppState.Sheets.Clear()
         AppState.Sheets.AddRange(sheets)
 
-        If sheets.Count = 0 Then
+        If sheets.Count = 0 AndAlso _plateGrid.Rows.Count > 0 Then
             Dim host As Form = FindForm()
             If host IsNot Nothing AndAlso host.Visible Then MessageBox.Show(Messages.Text32, Messages.Text02, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
