@@ -4,8 +4,12 @@ Imports AlphaCamRouter.Forms
 Imports App.Strings
 
 Public Class BatchRunTests
-    ''' <summary>The form's job: the first model, a part of the given size, a tool on the sizing row.</summary>
+    ''' <summary>
+    ''' The form's job on the Home tab, where its buttons are: the first model, a part of the given
+    ''' size, a tool on the sizing row.
+    ''' </summary>
     Private Shared Sub FillJob(form As MainForm, width As String, length As String, count As String)
+        form.GetMainTabs.SelectedTab = form.GetHomeTab
         form.ModelSelector.Text = StringTable.GetString284()
         form.PartWidthTextBox.Text = width : form.PartLength.Text = length : form.PartCount.Text = count
         form.PartSide.Text = "50" : form.PartTop.Text = "50" : form.PartBottom.Text = "50"
@@ -60,10 +64,40 @@ Public Class BatchRunTests
         File.Delete(listFile)
         ProgramHost.OnUi(Sub()
                              JobStore.ClearJobs(AppState.TempFile)
+                             form.GetMainTabs.SelectedTab = form.GetHomeTab
                              form.OptimizeButton.PerformClick()
                          End Sub)
         Assert.Equal({Messages.Text41}, ProgramHost.Messages)
         Assert.False(File.Exists(listFile))
         Assert.True(AppState.RouterApp.Visible AndAlso Not AppState.RouterApp.DisableUndo)
+    End Sub
+
+    <Fact>
+    Public Sub SaveUnderACustomerTestRunsTheJobAndKeepsItInTheCustomersRecords()
+        Dim form = ProgramHost.Form
+        Dim customer = "Test Müşteri " & Guid.NewGuid().ToString("N")
+        File.Delete(DrawingOf("Deneme"))
+        ProgramHost.OnUi(Sub()
+                             FillJob(form, "600", "800", "1")
+                             AppState.Log.Clear().Append("Deneme")
+                             form.CustomerSelector.Text = StringTable.GetString8()
+                             form.SaveCustomerButton.PerformClick()
+                         End Sub)
+        ' Without a customer name the job is run but not kept.
+        Assert.Equal({Messages.Text45}, ProgramHost.Messages)
+        Assert.True(File.Exists(DrawingOf("Deneme")))
+        Assert.True(AppState.RouterApp.Visible AndAlso Not AppState.RouterApp.DisableUndo)
+
+        ProgramHost.OnUi(Sub()
+                             form.CustomerSelector.Text = customer
+                             form.SaveCustomerButton.PerformClick()
+                             form.PartLength.Text = "900"
+                             form.SaveCustomerButton.PerformClick()
+                         End Sub)
+        Dim records = JobStore.LoadCustomerList(customer)
+        Assert.Equal({"800", "900"}, records.Select(Function(r) r(form.PartLength.Name)))
+        Assert.Equal(TitleNormalizer.ToSafeFileName("Deneme"), records(0)(StringTable.GetString82()))
+        Assert.Contains(TitleNormalizer.ToSafeFileName(customer), ProgramHost.OnUi(Function() form.CustomerSelector.Items.Cast(Of String)().ToList()))
+        File.Delete(JobStore.CustomerFile(customer))
     End Sub
 End Class
