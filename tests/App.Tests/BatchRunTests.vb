@@ -100,4 +100,85 @@ Public Class BatchRunTests
         Assert.Contains(TitleNormalizer.ToSafeFileName(customer), ProgramHost.OnUi(Function() form.CustomerSelector.Items.Cast(Of String)().ToList()))
         File.Delete(JobStore.CustomerFile(customer))
     End Sub
+
+    ''' <summary>
+    ''' Clicks the customer button and returns the record viewer once it has started (its browser
+    ''' start reports a message here).
+    ''' </summary>
+    Private Shared Function OpenViewer(form As MainForm) As RecordViewerForm
+        ProgramHost.Messages.Clear()
+        form.BeginInvoke(New Action(Sub() form.CustomerOpenButton.PerformClick()))
+        Return WaitViewer(Function(v) v IsNot Nothing AndAlso ProgramHost.Messages.Count > 0)
+    End Function
+
+    Private Shared Function WaitViewer(done As Func(Of RecordViewerForm, Boolean)) As RecordViewerForm
+        Dim viewer As RecordViewerForm = Nothing
+        For i = 1 To 100
+            viewer = CType(ProgramHost.Form.Invoke(Function() Application.OpenForms.OfType(Of RecordViewerForm)().FirstOrDefault()), RecordViewerForm)
+            If done(viewer) Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Return viewer
+    End Function
+
+    ''' <summary>Runs the action on the viewer's UI thread, answering its question with Yes.</summary>
+    Private Shared Sub OnViewer(viewer As RecordViewerForm, action As Action(Of RecordViewerForm, ContextMenuStrip))
+        Dim menu = CType(GetType(RecordViewerForm).GetProperty("ContextMenuMusteri", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(viewer), ContextMenuStrip)
+        ProgramHost.Answers.Enqueue(DialogResult.Yes)
+        ProgramHost.Form.Invoke(Sub() action(viewer, menu))
+        ProgramHost.Answers.Clear()
+    End Sub
+
+    Private Shared Function ViewerFile(viewer As RecordViewerForm) As String
+        Return CStr(GetType(RecordViewerForm).GetField("initialUrl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(viewer))
+    End Function
+
+    <Fact>
+    Public Sub RecordViewerShowsACustomersRecordsAppliesOneAndDeletesThem()
+        Dim form = ProgramHost.Form
+        Dim customer = "Kayit " & Guid.NewGuid().ToString("N")
+        Dim ngc = {Path.Combine(RecordFiles.dosyaYolu, "Kayit1.ngc"), Path.Combine(RecordFiles.dosyaYolu, "Kayit2.ngc")}
+        ProgramHost.OnUi(Sub()
+                             FillJob(form, "600", "800", "1")
+                             AppState.Log.Clear().Append("Kayit1") : JobStore.SaveCustomerList(form, customer)
+                             FillJob(form, "600", "900", "1")
+                             AppState.Log.Clear().Append("Kayit2") : JobStore.SaveCustomerList(form, customer)
+                             form.CustomerSelector.Text = customer
+                         End Sub)
+        For Each f In ngc
+            File.WriteAllText(f, "G0 X0 Y0" & vbLf & "G1 X600 Y800" & vbLf)
+        Next
+        ' The page the previews navigate to ships beside the program and defines what they call.
+        Dim page = File.ReadAllText(Path.Combine(Path.GetDirectoryName(New Uri(GetType(MainForm).Assembly.CodeBase).LocalPath), StringTable.GetString1389()))
+        For Each script In {StringTable.GetString102(), StringTable.CachedString409()}
+            Assert.Contains("function " & script.Substring(0, script.IndexOf("("c)) & "(", page)
+        Next
+
+        ' One row per record; the selected record's NC file goes to the preview. Deleting the
+        ' selected record deletes its NC file too.
+        Dim viewer = OpenViewer(form)
+        Dim shown As New List(Of String)
+        OnViewer(viewer, Sub(v, menu)
+                             shown.Add(CStr(v.ListGrid.Rows.Count))
+                             v.ListGrid.CurrentCell = v.ListGrid.Rows(0).Cells(0) : shown.Add(ViewerFile(v))
+                             v.ListGrid.CurrentCell = v.ListGrid.Rows(1).Cells(0) : shown.Add(ViewerFile(v))
+                             menu.Items(0).PerformClick()
+                         End Sub)
+        Assert.Equal({"2", ngc(0), ngc(1)}, shown)
+        Assert.False(File.Exists(ngc(1)))
+        Assert.Single(JobStore.LoadCustomerList(customer))
+
+        ' A double-click fills the form from the record and hands its NC file to the form's viewer.
+        OnViewer(viewer, Sub(v, menu) GetType(RecordViewerForm).GetMethod("DataGridView1_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(v, {v.ListGrid, EventArgs.Empty}))
+        Assert.Null(WaitViewer(Function(v) v Is Nothing))
+        Assert.Equal({"800", ngc(0)}, ProgramHost.OnUi(Function() {form.PartLength.Text, CStr(form.Tag)}))
+
+        ' Deleting all of the customer's records empties the customer's file and closes the viewer.
+        viewer = OpenViewer(form)
+        OnViewer(viewer, Sub(v, menu) menu.Items(2).PerformClick())
+        Assert.Null(WaitViewer(Function(v) v Is Nothing))
+        Assert.Empty(JobStore.LoadCustomerList(customer))
+        ProgramHost.OnUi(Sub() form.Tag = Nothing)
+        File.Delete(ngc(0)) : File.Delete(JobStore.CustomerFile(customer))
+    End Sub
 End Class
