@@ -29,7 +29,10 @@ Public Class BatchRunTests
         Dim listFile = Path.Combine(AppState.DataFolder, StringTable.CachedString724())
         Dim style = AppState.RouterApp.LicomdirPath & StringTable.CachedString442() & StringTable.GetString796() & StringTable.CachedString443()
         File.Delete(style)
+        BoardRepository.SaveBoards(Nothing)
         ProgramHost.OnUi(Sub()
+                             ' No plate in the plates file, as the Optimize tab shows.
+                             form.GetMainTabs.SelectedTab = form.GetOptimizeTab
                              JobStore.ClearJobs(AppState.TempFile)
                              FillJob(form, "600", "800", "2") : form.AddButton.PerformClick()
                              FillJob(form, "400", "500", "1") : form.AddButton.PerformClick()
@@ -111,11 +114,14 @@ Public Class BatchRunTests
         Return WaitViewer(Function(v) v IsNot Nothing AndAlso ProgramHost.Messages.Count > 0)
     End Function
 
+    ''' <summary>The open record viewer once done holds, checked on the UI thread between its events.</summary>
     Private Shared Function WaitViewer(done As Func(Of RecordViewerForm, Boolean)) As RecordViewerForm
         Dim viewer As RecordViewerForm = Nothing
         For i = 1 To 100
-            viewer = CType(ProgramHost.Form.Invoke(Function() Application.OpenForms.OfType(Of RecordViewerForm)().FirstOrDefault()), RecordViewerForm)
-            If done(viewer) Then Exit For
+            If CBool(ProgramHost.Form.Invoke(Function()
+                                                   viewer = Application.OpenForms.OfType(Of RecordViewerForm)().FirstOrDefault()
+                                                   Return done(viewer)
+                                               End Function)) Then Exit For
             Threading.Thread.Sleep(50)
         Next
         Return viewer
