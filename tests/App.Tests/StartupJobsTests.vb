@@ -18,6 +18,7 @@ Public Class StartupJobsTests
             ' The CAM closed: the reference released and no process of it running.
             AppState.RouterApp = Nothing
             tick() : tick()
+            ' A minute of failures and the grace time over: without a reset the next failure asks.
             MoveBack("_firstAttemptTime", 61) : MoveBack("_lastSaveTime", 1)
             ' A CAM that answers the probe again starts the count anew.
             AppState.RouterApp = cam
@@ -40,6 +41,7 @@ Public Class StartupJobsTests
         End Try
     End Sub
 
+    ''' <summary>Sets one of the watchdog's times back, as if that many seconds had passed.</summary>
     Private Shared Sub MoveBack(field As String, seconds As Integer)
         Dim info = GetType(MainForm).GetField(field, BindingFlags.Instance Or BindingFlags.NonPublic)
         ProgramHost.OnUi(Sub() info.SetValue(ProgramHost.Form, DateTime.Now.AddSeconds(-seconds)))
