@@ -23,7 +23,7 @@ Public NotInheritable Class ProgramHost
                     Dim ui As New Thread(AddressOf RunProgram) With {.IsBackground = True}
                     ui.SetApartmentState(ApartmentState.STA)
                     ui.Start()
-                    _ready.WaitOne()
+                    If Not _ready.WaitOne(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException()
                 End If
             End SyncLock
             Return _form

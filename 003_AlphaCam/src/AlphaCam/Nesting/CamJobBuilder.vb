@@ -45,7 +45,7 @@ Namespace AlphaCam.Nesting
                     For rowIndex As Integer = 0 To grid.Rows.Count - 1
                         Dim toolRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
 
-                        If Not toolRow Is Nothing AndAlso toolRow.IsActive Then
+                        If Not toolRow Is Nothing AndAlso toolRow.Enabled Then
                             If ToolpathOperations.IsEnabled(toolRow) Then
                                 ToolpathOperations.ProcessSession(activeDrawing, session, toolRow)
                             Else

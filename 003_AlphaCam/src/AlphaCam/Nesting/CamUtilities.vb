@@ -245,33 +245,6 @@ Friend Module CamUtilities
         Public Property Corners As String
         Public Property Layer As String
         Public Property Direction As Integer
-
-        ''' <summary>
-        ''' The row takes part in a run only while its enable cell is checked. IsActive, Active and
-        ''' IsValid all read that one cell, so every routine filters the rows the same way.
-        ''' </summary>
-        Public Function IsActive() As Boolean
-            Return Enabled
-        End Function
-
-        Public ReadOnly Property Active As Boolean
-            Get
-                Return Enabled
-            End Get
-        End Property
-
-        Public Function IsValid() As Boolean
-            Return Enabled
-        End Function
-
-        ''' <summary>
-        ''' The cut depth is the step column (GetString328), which ReadToolRow keeps in Diameter.
-        ''' </summary>
-        Public ReadOnly Property CutDepth As Double
-            Get
-                Return Diameter
-            End Get
-        End Property
     End Class
 
 End Module

@@ -49,7 +49,7 @@ Friend Module CutPathGenerator
                 For Each grid As DataGridView In {_form.TeamSettingsGrid, _form.GetSizingGrid()}
                     For i As Integer = 0 To grid.Rows.Count - 1
                         Dim row As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, i)
-                        If Not row Is Nothing AndAlso row.IsActive Then
+                        If Not row Is Nothing AndAlso row.Enabled Then
                             If ToolpathOperations.IsEnabled(row) Then
                                 ToolpathOperations.ProcessSession(_drawing, session, row)
                             Else

@@ -41,7 +41,7 @@ Namespace AlphaCam.Nesting
             For Each grid In {form.TeamSettingsGrid, form.GetSizingGrid}
                 For rowIndex = 0 To grid.Rows.Count - 1
                     Dim row = CamUtilities.ReadToolRow(grid, rowIndex)
-                    If row Is Nothing OrElse Not row.IsActive() Then Continue For
+                    If row Is Nothing OrElse Not row.Enabled Then Continue For
                     ' Enabled rows go only to the session and never reach the layer dispatch
                     ' below.
                     If ToolpathOperations.IsEnabled(row) Then

@@ -45,7 +45,7 @@ Module ToolpathBuilder2
         For Each grid As DataGridView In New DataGridView() {ownerForm.TeamSettingsGrid, ownerForm.GetSizingGrid}
             For rowIndex As Integer = 0 To grid.Rows.Count - 1
                 Dim tool As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
-                If tool IsNot Nothing AndAlso tool.IsActive() Then
+                If tool IsNot Nothing AndAlso tool.Enabled Then
                     If ToolpathOperations.IsEnabled(tool) Then
                         ToolpathOperations.ProcessSession(camDrawing, session, tool)
                     Else

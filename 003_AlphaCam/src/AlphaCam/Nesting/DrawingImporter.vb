@@ -141,15 +141,15 @@ Namespace AlphaCam.Nesting
             Dim bottomEdge As Double = NumericText.ParseNumber(mainWindow.PartBottom.Text)
             Dim topEdge As Double = NumericText.ParseNumber(mainWindow.PartTop.Text)
 
-            Dim keepProportion As Double = NumericText.ParseNumber(mainWindow.KeepProportionValue())
-            Dim margin As Double = NumericText.ParseNumber(mainWindow.MarginValue())
-            Dim stretchX As Double = NumericText.ParseNumber(mainWindow.StretchXValue())
-            Dim stretchY As Double = NumericText.ParseNumber(mainWindow.StretchYValue())
-            Dim rotation As Double = NumericText.ParseNumber(mainWindow.RotationValue())
-            Dim alignX As String = mainWindow.AlignXValue()
-            Dim alignY As String = mainWindow.AlignYValue()
-            Dim offsetX As Double = NumericText.ParseNumber(mainWindow.OffsetXValue())
-            Dim offsetY As Double = NumericText.ParseNumber(mainWindow.OffsetYValue())
+            Dim keepProportion As Double = NumericText.ParseNumber(mainWindow.ScaleFlag)
+            Dim margin As Double = NumericText.ParseNumber(mainWindow.ScaleOffset)
+            Dim stretchX As Double = NumericText.ParseNumber(mainWindow.XAxisFlag)
+            Dim stretchY As Double = NumericText.ParseNumber(mainWindow.YAxisFlag)
+            Dim rotation As Double = NumericText.ParseNumber(mainWindow.AngleValue)
+            Dim alignX As String = mainWindow.PositionX
+            Dim alignY As String = mainWindow.PositionY
+            Dim offsetX As Double = NumericText.ParseNumber(mainWindow.XOffset)
+            Dim offsetY As Double = NumericText.ParseNumber(mainWindow.YOffset)
 
             If drawFrame Then
                 Dim frame As Path = activeDrawing.CreateRectangle(0, 0, plateWidth, plateHeight)
@@ -180,7 +180,7 @@ Namespace AlphaCam.Nesting
             End If
 
             ' The flag values count as on only when they parse to exactly 1.
-            Return ExportToTempDrawing(acam, sourcePath, NumericText.ParseNumber(mainWindow.PartWidthTextBox.Text), NumericText.ParseNumber(mainWindow.PartLength.Text), NumericText.ParseNumber(mainWindow.PartSide.Text), NumericText.ParseNumber(mainWindow.PartBottom.Text), NumericText.ParseNumber(mainWindow.PartTop.Text), NumericText.ParseNumber(mainWindow.KeepProportionValue()) = 1, NumericText.ParseNumber(mainWindow.MarginValue()), NumericText.ParseNumber(mainWindow.StretchXValue()) = 1, NumericText.ParseNumber(mainWindow.StretchYValue()) = 1, NumericText.ParseNumber(mainWindow.RotationValue()), mainWindow.AlignXValue(), mainWindow.AlignYValue(), NumericText.ParseNumber(mainWindow.OffsetXValue()), NumericText.ParseNumber(mainWindow.OffsetYValue()), showMessages)
+            Return ExportToTempDrawing(acam, sourcePath, NumericText.ParseNumber(mainWindow.PartWidthTextBox.Text), NumericText.ParseNumber(mainWindow.PartLength.Text), NumericText.ParseNumber(mainWindow.PartSide.Text), NumericText.ParseNumber(mainWindow.PartBottom.Text), NumericText.ParseNumber(mainWindow.PartTop.Text), NumericText.ParseNumber(mainWindow.ScaleFlag) = 1, NumericText.ParseNumber(mainWindow.ScaleOffset), NumericText.ParseNumber(mainWindow.XAxisFlag) = 1, NumericText.ParseNumber(mainWindow.YAxisFlag) = 1, NumericText.ParseNumber(mainWindow.AngleValue), mainWindow.PositionX, mainWindow.PositionY, NumericText.ParseNumber(mainWindow.XOffset), NumericText.ParseNumber(mainWindow.YOffset), showMessages)
         End Function
 
         ''' <summary>
@@ -337,15 +337,15 @@ Namespace AlphaCam.Nesting
             Dim bottomEdge As Double = NumericText.ParseNumber(mainWindow.PartBottom.Text)
             Dim topEdge As Double = NumericText.ParseNumber(mainWindow.PartTop.Text)
 
-            Dim keepProportion As Boolean = NumericText.ParseNumber(mainWindow.KeepProportionValue()) = 1
-            Dim margin As Double = NumericText.ParseNumber(mainWindow.MarginValue())
-            Dim stretchX As Boolean = NumericText.ParseNumber(mainWindow.StretchXValue()) = 1
-            Dim stretchY As Boolean = NumericText.ParseNumber(mainWindow.StretchYValue()) = 1
-            Dim rotation As Double = NumericText.ParseNumber(mainWindow.RotationValue())
-            Dim alignX As String = mainWindow.AlignXValue()
-            Dim alignY As String = mainWindow.AlignYValue()
-            Dim offsetX As Double = NumericText.ParseNumber(mainWindow.OffsetXValue())
-            Dim offsetY As Double = NumericText.ParseNumber(mainWindow.OffsetYValue())
+            Dim keepProportion As Boolean = NumericText.ParseNumber(mainWindow.ScaleFlag) = 1
+            Dim margin As Double = NumericText.ParseNumber(mainWindow.ScaleOffset)
+            Dim stretchX As Boolean = NumericText.ParseNumber(mainWindow.XAxisFlag) = 1
+            Dim stretchY As Boolean = NumericText.ParseNumber(mainWindow.YAxisFlag) = 1
+            Dim rotation As Double = NumericText.ParseNumber(mainWindow.AngleValue)
+            Dim alignX As String = mainWindow.PositionX
+            Dim alignY As String = mainWindow.PositionY
+            Dim offsetX As Double = NumericText.ParseNumber(mainWindow.XOffset)
+            Dim offsetY As Double = NumericText.ParseNumber(mainWindow.YOffset)
 
             If drawFrame Then
                 Dim frame As Path = activeDrawing.CreateRectangle(0, 0, plateWidth, plateHeight)

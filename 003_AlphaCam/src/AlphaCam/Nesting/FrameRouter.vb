@@ -41,7 +41,7 @@ Module FrameRouter
 		For Each grid As DataGridView In {partForm.TeamSettingsGrid, partForm.GetSizingGrid}
 			For rowIndex = 0 To grid.Rows.Count - 1
 				Dim settingsRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
-				If ((settingsRow Is Nothing) OrElse (Not settingsRow.IsActive())) Then Continue For
+				If ((settingsRow Is Nothing) OrElse (Not settingsRow.Enabled)) Then Continue For
 				If ToolpathOperations.IsEnabled(settingsRow) Then
 					ToolpathOperations.ProcessSession(camDrawing, session, settingsRow)
 					Continue For

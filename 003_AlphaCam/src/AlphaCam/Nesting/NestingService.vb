@@ -25,10 +25,10 @@ Module NestingService
     ''' <param name="innerMargin">İç sheet için oran bilgisi</param>
     Public Sub NestSingleRectangle(nestDataName As String, partName As String, width As Double, height As Double, Optional innerMargin As SheetPart = Nothing)
         Dim part As New Sheet()
-        part.SetName(partName)
-        part.SetWidth(width)
-        part.SetHeight(height)
-        part.SetCount(0)
+        part.Name = partName
+        part.Width = width
+        part.Height = height
+        part.Count = 0
         Dim parts As New List(Of Sheet) From {part}
         NestParts(nestDataName, parts, innerMargin)
     End Sub
@@ -53,16 +53,16 @@ Module NestingService
                         Dim sheetPath As AlphaCAMRouter.Path = CreatePartPath(acamDrawing, part, sheetPositionX, 0, innerMargin)
                         ' A count of 0 shows the fixed text in the name instead of the number. The
                         ' count itself is passed on unchanged.
-                        sheetPath.Name = String.Format(CultureInfo.InvariantCulture, StringTable.CachedString425(), If(String.IsNullOrWhiteSpace(part.GetCode()), StringTable.CachedString426(), part.GetCode()), part.GetWidth(), part.GetHeight(), If(part.GetCount() = 0, StringTable.CachedString427(), part.GetCount().ToString()))
+                        sheetPath.Name = String.Format(CultureInfo.InvariantCulture, StringTable.CachedString425(), If(String.IsNullOrWhiteSpace(part.Code), StringTable.CachedString426(), part.Code), part.Width, part.Height, If(part.Count = 0, StringTable.CachedString427(), part.Count.ToString()))
                         ' Every sheet gets the first material of the drawing and the glue
                         ' thickness current at call time.
-                        nestData.AddSheet(sheetPath, CStr(CallByName(acamDrawing.Materials.Cast(Of Object)().ElementAtOrDefault(0), StringTable.CachedString428(), CallType.Get)), GetGlueThickness(), part.GetCount())
+                        nestData.AddSheet(sheetPath, CStr(CallByName(acamDrawing.Materials.Cast(Of Object)().ElementAtOrDefault(0), StringTable.CachedString428(), CallType.Get)), GetGlueThickness(), part.Count)
 
                         sheetCount += 1
                         ' Sheets are laid along X at Y = 0 with a 200 gap after each. With widths
                         ' 2800 and 2070, the second sheet starts at 3000 and a third would start
                         ' at 5070.
-                        sheetPositionX += part.GetWidth() + 200
+                        sheetPositionX += part.Width + 200
                     End If
                 Next
             End If
@@ -113,13 +113,13 @@ Module NestingService
     Private Function CreatePartPath(acamDrawing As AlphaCAMRouter.Drawing, part As Sheet, offsetX As Double, offsetY As Double, innerMargin As SheetPart) As AlphaCAMRouter.Path
         ' A blank name, or the fixed name (trimmed, any case), draws a plain rectangle. Any other
         ' name is looked up as a part in the nesting and placed at the offset.
-        If String.IsNullOrWhiteSpace(part.GetName()) OrElse String.Equals(part.GetName().Trim(), StringTable.GetString183(), StringComparison.OrdinalIgnoreCase) Then
+        If String.IsNullOrWhiteSpace(part.Name) OrElse String.Equals(part.Name.Trim(), StringTable.GetString183(), StringComparison.OrdinalIgnoreCase) Then
             Return CreateRectanglePart(acamDrawing, part, offsetX, offsetY, innerMargin)
         End If
 
         Dim nestingObject As Object = CallByName(AcamApp.Nesting, StringTable.CachedString431(), CallType.Get)
-        Dim partObject As Object = CallByName(nestingObject, StringTable.CachedString437(), CallType.Get, part.GetName())
-        If partObject Is Nothing Then Throw New InvalidOperationException(StringTable.CachedString438() & part.GetName())
+        Dim partObject As Object = CallByName(nestingObject, StringTable.CachedString437(), CallType.Get, part.Name)
+        If partObject Is Nothing Then Throw New InvalidOperationException(StringTable.CachedString438() & part.Name)
 
         CallByName(partObject, StringTable.CachedString439(), CallType.Method, offsetX, offsetY)
         ' The placed part is taken to be the last geometry in the drawing, so nothing may add
@@ -132,31 +132,31 @@ Module NestingService
     ''' </summary>
     Private Function CreateRectanglePart(acamDrawing As AlphaCAMRouter.Drawing, part As Sheet, offsetX As Double, offsetY As Double, innerMargin As SheetPart) As AlphaCAMRouter.Path
         ' 1) Dış (stok) dikdörtgen
-        Dim outerRect As AlphaCAMRouter.Path = acamDrawing.CreateRectangle(offsetX, offsetY, offsetX + part.GetWidth(), offsetY + part.GetHeight())
+        Dim outerRect As AlphaCAMRouter.Path = acamDrawing.CreateRectangle(offsetX, offsetY, offsetX + part.Width, offsetY + part.Height)
         outerRect.Color = AlphaCAMRouter.AcamColor.acamYELLOW
         outerRect.Sheet = True
 
         Dim innerOffsetX As Double, innerOffsetY As Double, innerLength As Double, innerWidth As Double
 
         ' 2) Met Metni varsa → doğrudan ondan al
-        If Not String.IsNullOrWhiteSpace(part.GetCode()) Then
+        If Not String.IsNullOrWhiteSpace(part.Code) Then
             ' A part with a code gets an inner rectangle only when clamped. Its offsets and size
             ' then come from the part itself, and the margin ratio is ignored.
-            If Not part.GetClamped() Then
+            If Not part.Clamped Then
                 Return outerRect
             End If
-            innerOffsetX = part.GetOffsetX()
-            innerOffsetY = part.GetOffsetY()
-            innerLength = part.GetPartWidth()
-            innerWidth = part.GetPartHeight()
+            innerOffsetX = part.OffsetX
+            innerOffsetY = part.OffsetY
+            innerLength = part.PartWidth
+            innerWidth = part.PartHeight
         ElseIf innerMargin IsNot Nothing AndAlso innerMargin.HasArea() Then
             ' 3) Met Metni yoksa kullanıcı oranından otomatik hesapla
-            innerLength = part.GetWidth() * innerMargin.Ratio()
-            innerWidth = part.GetHeight() * innerMargin.Ratio()
+            innerLength = part.Width * innerMargin.Ratio()
+            innerWidth = part.Height * innerMargin.Ratio()
             ' The inner area keeps the outer proportions and is centred. For 2800 x 2070 with a
             ' ratio of 0.9 it is 2520 x 1863, at offsets 140 and 103.5.
-            innerOffsetX = (part.GetWidth() - innerLength) / 2
-            innerOffsetY = (part.GetHeight() - innerWidth) / 2
+            innerOffsetX = (part.Width - innerLength) / 2
+            innerOffsetY = (part.Height - innerWidth) / 2
         Else
             Return outerRect
         End If

@@ -48,7 +48,7 @@ Module PanelRouter
 		For Each grid As DataGridView In {partForm.TeamSettingsGrid, partForm.GetSizingGrid}
 			For rowIndex = 0 To grid.Rows.Count - 1
 				Dim settingsRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
-				If ((settingsRow Is Nothing) OrElse (Not settingsRow.IsActive())) Then Continue For
+				If ((settingsRow Is Nothing) OrElse (Not settingsRow.Enabled)) Then Continue For
 				' Rows enabled for the session bypass the layer dispatch below.
 				If ToolpathOperations.IsEnabled(settingsRow) Then
 					ToolpathOperations.ProcessSession(camDrawing, session, settingsRow)

@@ -36,7 +36,7 @@ Friend Module PocketGenerator
         For Each grid As DataGridView In New DataGridView() {mainWindow.TeamSettingsGrid, mainWindow.GetSizingGrid}
             For k As Integer = 0 To grid.Rows.Count - 1
                 Dim row As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, k)
-                If row IsNot Nothing AndAlso row.Active Then
+                If row IsNot Nothing AndAlso row.Enabled Then
                     If ToolpathOperations.IsEnabled(row) Then
                         ToolpathOperations.ProcessSession(activeDrawing, session, row)
                     Else

@@ -48,7 +48,7 @@ Module PocketingModule
             For rowIndex As Integer = 0 To grid.Rows.Count - 1
                 Dim tool As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
 
-                If tool IsNot Nothing AndAlso tool.IsActive Then
+                If tool IsNot Nothing AndAlso tool.Enabled Then
                     If ToolpathOperations.IsEnabled(tool) Then
                         ToolpathOperations.ProcessSession(activeDrawing, session, tool)
                     Else

@@ -177,10 +177,10 @@ Namespace AlphaCam.Nesting
                 ' count of 0.
                 If jobs.Count = 0 Then
                     Dim defaultSheet As New Sheet()
-                    defaultSheet.SetName(StringTable.GetString183())
-                    defaultSheet.SetWidth(NumericText.ParseNumber(currentForm.PlateWidth.Text))
-                    defaultSheet.SetHeight(NumericText.ParseNumber(currentForm.PlateLength.Text))
-                    defaultSheet.SetCount(0)
+                    defaultSheet.Name = StringTable.GetString183()
+                    defaultSheet.Width = NumericText.ParseNumber(currentForm.PlateWidth.Text)
+                    defaultSheet.Height = NumericText.ParseNumber(currentForm.PlateLength.Text)
+                    defaultSheet.Count = 0
                     jobs.Add(defaultSheet)
                 End If
 

@@ -74,7 +74,7 @@ Module ToolpathGenerator
                 For i As Integer = 0 To grid.Rows.Count - 1
                     Dim toolRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, i)
                     ' Rows handled by the session skip the layer switch entirely.
-                    If toolRow IsNot Nothing AndAlso toolRow.IsValid() Then
+                    If toolRow IsNot Nothing AndAlso toolRow.Enabled Then
                         If ToolpathOperations.IsEnabled(toolRow) Then
                             ToolpathOperations.ProcessSession(drawing, session, toolRow)
                             Continue For

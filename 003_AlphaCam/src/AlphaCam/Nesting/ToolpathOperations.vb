@@ -41,7 +41,7 @@ Module ToolpathOperations
         settings.Kind = CType(ParseOperationKind(tool.Corners), OperationKind)
         settings.Mode = mode
         settings.ToolNumber = tool.Direction
-        settings.StartDepth = tool.CutDepth
+        settings.StartDepth = tool.Diameter
         settings.CutFeed = tool.Feedrate
         settings.Stock = tool.Depth
         settings.NumberOfCuts = tool.Passes

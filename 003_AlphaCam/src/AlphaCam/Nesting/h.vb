@@ -147,16 +147,16 @@ Public Class Board
 
     Public Function ToPiece(count As Integer) As Sheet
         Dim piece As New Sheet()
-        piece.SetName(StringTable.GetString183())
-        piece.SetCode(Me.Name)
-        piece.SetWidth(Me.Width)
-        piece.SetHeight(Me.Height)
-        piece.SetCount(count)
-        piece.SetClamped(Me.IsPlaced)
-        piece.SetOffsetX(Me.X)
-        piece.SetOffsetY(Me.Y)
-        piece.SetPartWidth(Me.ItemWidth)
-        piece.SetPartHeight(Me.ItemHeight)
+        piece.Name = StringTable.GetString183()
+        piece.Code = Me.Name
+        piece.Width = Me.Width
+        piece.Height = Me.Height
+        piece.Count = count
+        piece.Clamped = Me.IsPlaced
+        piece.OffsetX = Me.X
+        piece.OffsetY = Me.Y
+        piece.PartWidth = Me.ItemWidth
+        piece.PartHeight = Me.ItemHeight
         Return piece
     End Function
 

@@ -334,34 +334,5 @@ Partial Public Class MainForm
         End Set
     End Property
 
-    ' The same nine settings under the names DrawingImporter reads them by.
-    Public Function KeepProportionValue() As String
-        Return ScaleFlag
-    End Function
-    Public Function MarginValue() As String
-        Return ScaleOffset
-    End Function
-    Public Function StretchXValue() As String
-        Return XAxisFlag
-    End Function
-    Public Function StretchYValue() As String
-        Return YAxisFlag
-    End Function
-    Public Function RotationValue() As String
-        Return AngleValue
-    End Function
-    Public Function AlignXValue() As String
-        Return PositionX
-    End Function
-    Public Function AlignYValue() As String
-        Return PositionY
-    End Function
-    Public Function OffsetXValue() As String
-        Return XOffset
-    End Function
-    Public Function OffsetYValue() As String
-        Return YOffset
-    End Function
-
 End Class
 End Namespace

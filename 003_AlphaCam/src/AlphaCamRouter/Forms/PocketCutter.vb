@@ -54,7 +54,7 @@ Namespace AlphaCamRouter.Forms
 
                     Dim toolRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
 
-                    If toolRow IsNot Nothing AndAlso toolRow.IsActive Then
+                    If toolRow IsNot Nothing AndAlso toolRow.Enabled Then
 
                         If ToolpathOperations.IsEnabled(toolRow) Then
 
