@@ -344,7 +344,8 @@ Public Class JobStore
         ElseIf TypeOf control Is ComboBox Then
             Dim combo As ComboBox = DirectCast(control, ComboBox)
             Dim index As Integer = combo.FindStringExact(value)
-            If index >= 0 Then combo.SelectedIndex = index Else combo.Text = value
+            ' The index is cleared first: a Text that matches no item leaves the old index in place.
+            If index >= 0 Then combo.SelectedIndex = index Else combo.SelectedIndex = -1 : combo.Text = value
         Else
             control.Text = value
         End If
