@@ -70,7 +70,10 @@ Partial Public Class MainForm
         AddHandler CsvSaveButton.Click, AddressOf SaveSettingsFromForm
         AddHandler CsvCloseButton.Click, AddressOf HideSettingsPanel
         AddHandler CsvFilesComboBox.SelectedIndexChanged, AddressOf OnFileSelected
-        AddHandler HandleTypeSelector.SelectedIndexChanged, AddressOf RefreshFolderFromText
+        ' The selector has no items, so its type is typed: the text change is the type change.
+        AddHandler HandleTypeSelector.TextChanged, AddressOf RefreshFolderFromText
+        ' The handle fields show while the handle is on.
+        AddHandler HandleEnabled.CheckedChanged, Sub() HandleGroup.Visible = HandleEnabled.Checked
         AddHandler SmallPartCheckBox.CheckedChanged, AddressOf UpdateOptionControls
         AddHandler ModelSelector.TextChanged, AddressOf OnModelChanged
         AddHandler GetWaveCheck.CheckedChanged, AddressOf OnSourceChanged
@@ -226,6 +229,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub LoadCsvFileList()
         CsvFilesComboBox.Items.Clear()
+        ' A name left in the box would be picked again when the list opens, and imported.
+        CsvFilesComboBox.Text = StringTable.GetString8()
         If _importOptions Is Nothing OrElse String.IsNullOrWhiteSpace(_importOptions.Folder) OrElse Not IO.Directory.Exists(_importOptions.Folder) Then Return
         For Each filePath In IO.Directory.GetFiles(_importOptions.Folder)
             CsvFilesComboBox.Items.Add(IO.Path.GetFileName(filePath))
