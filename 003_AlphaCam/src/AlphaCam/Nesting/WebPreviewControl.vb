@@ -25,6 +25,9 @@ Namespace AlphaCam.Nesting
         End Sub
 
         Public Async Sub StartInitialization()
+            ' The listener comes first, so the help folder is served even where the browser
+            ' runtime cannot start.
+            StartServer()
             ' A second call reuses the existing CoreWebView2 instead of creating another
             ' environment.
             If webView.CoreWebView2 Is Nothing Then
@@ -34,7 +37,6 @@ Namespace AlphaCam.Nesting
             End If
             ' The listener must be running before Source is set, so the first navigation gets an
             ' answer. The page URL and the listener prefix share serverPort.
-            StartServer()
             webView.Source = New Uri(StringTable.CachedString707() & serverPort & StringTable.GetString1392())
         End Sub
 
