@@ -144,6 +144,19 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
+    ''' Tab is a dialog key and never reaches the form's KeyDown, so the group navigation takes it
+    ''' here; inside a grid the keys stay with the grid.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        Dim current As Control = ActiveControl
+        While current IsNot Nothing AndAlso Not TypeOf current Is DataGridView
+            current = current.Parent
+        End While
+        If current Is Nothing AndAlso _currentPanel.ProcessNavigationKey(keyData) Then Return True
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    ''' <summary>
     ''' Runs the job now on the form in the CAM application, through the same dispatch as the batch.
     ''' </summary>
     Private Sub RunCurrentJob(ByVal sender As Object, ByVal e As EventArgs)
