@@ -85,7 +85,7 @@ Public Class OptimizeAndToolsTests
                                               End Function)
             Assert.True(published)
             ' A count that is no number counts as 0, "as many as needed".
-            Assert.Equal({"A 2100 2800 3", "B 1830 3660 0"}, AppState.Sheets.Select(Function(s) $"{s.GetCode()} {s.GetWidth()} {s.GetHeight()} {s.GetCount()}"))
+            Assert.Equal({"A 2100 2800 3", "B 1830 3660 0"}, AppState.Sheets.Select(Function(s) $"{s.Code} {s.Width} {s.Height} {s.Count}"))
 
             ' With none picked nothing is published and the user is told.
             published = ProgramHost.OnUi(Function()
