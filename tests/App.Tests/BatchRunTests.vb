@@ -6,7 +6,7 @@ Imports App.Strings
 Public Class BatchRunTests
     ''' <summary>
     ''' The form's job on the Home tab, where its buttons are: the first model, a part of the given
-    ''' size, a tool on the sizing row.
+    ''' size, a tool on the sizing row, no bottom face and no handle.
     ''' </summary>
     Private Shared Sub FillJob(form As MainForm, width As String, length As String, count As String)
         form.GetMainTabs.SelectedTab = form.GetHomeTab
@@ -16,6 +16,7 @@ Public Class BatchRunTests
         form.PlateThickness.Text = "18" : form.PlateWidth.Text = "2100" : form.PlateLength.Text = "2800"
         form.GetSizingGrid.Rows(0).Cells(StringTable.GetString997()).Value = "Freze_10"
         form.BottomCleaning.Text = "Freze_10" : form.BottomCleaningSpeed.Text = "3000"
+        form.BottomSurface.Checked = False : form.HandleEnabled.Checked = False
     End Sub
 
     ''' <summary>The drawing a routine saves for the run named name (AppState.Log).</summary>

@@ -73,6 +73,12 @@ Public Class OptimizeAndToolsTests
         IO.File.SetLastWriteTime(file, written)
     End Sub
 
+    ''' <summary>No plates file, and the Optimize tab's list read again, for the tests after.</summary>
+    Private Shared Sub RemovePlates()
+        IO.File.Delete(IO.Path.Combine(AppState.DataFolder, StringTable.GetString184()))
+        ProgramHost.OnUi(Sub() Form.GetOptimizeTab.Controls.OfType(Of CutPlanPanel)().Single().ReloadAll())
+    End Sub
+
     <Fact>
     Public Sub OptimizeTabPublishesThePickedPlatesAsSheets()
         BoardRepository.SaveBoards({Plate("A", 2100, 2800), Plate("B", 1830, 3660)})
@@ -98,7 +104,7 @@ Public Class OptimizeAndToolsTests
             Assert.Empty(AppState.Sheets)
             Assert.Contains(Messages.Text32, ProgramHost.Messages)
         Finally
-            IO.File.Delete(IO.Path.Combine(AppState.DataFolder, StringTable.GetString184()))
+            RemovePlates()
         End Try
     End Sub
 
@@ -148,7 +154,7 @@ Public Class OptimizeAndToolsTests
             Dim names = ProgramHost.OnUi(Function() panel.Controls.OfType(Of DataGridView)().Single().Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)).ToList())
             Assert.Equal({"B"}, names)
         Finally
-            IO.File.Delete(IO.Path.Combine(AppState.DataFolder, StringTable.GetString184()))
+            RemovePlates()
         End Try
     End Sub
 

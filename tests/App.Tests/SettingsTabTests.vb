@@ -85,6 +85,7 @@ Public Class SettingsTabTests
         Dim toolName = AppState.Aliases.Keys.First()
         Dim result = OnToolGrid(Function() ProgramHost.OnUi(Function()
                                                                 Cell(0, Tool).Value = toolName
+                                                                Cell(2, Enable).Value = False
                                                                 Cell(0, Enable).Value = True
                                                                 Cell(1, Enable).Value = True
                                                                 Cell(3, Enable).Value = True
@@ -122,6 +123,7 @@ Public Class SettingsTabTests
         Dim rows = OnToolGrid(Function()
                                   Dim points = ProgramHost.OnUi(Function()
                                                                     Form.GetMainTabs.SelectedTab = Form.GetHomeTab
+                                                                    grid.CurrentCell = grid.Rows(0).Cells(0)
                                                                     Dim from = grid.GetCellDisplayRectangle(1, 0, False)
                                                                     Dim target = grid.GetCellDisplayRectangle(1, 3, False)
                                                                     Return {New Drawing.Point(from.X + 2, from.Y + 2), grid.PointToScreen(New Drawing.Point(target.X + 2, target.Y + 2))}
@@ -158,18 +160,21 @@ Public Class SettingsTabTests
     Public Sub TabMovesToTheNextEnabledToolRowAndShiftTabBack()
         Dim grid = Form.TeamSettingsGrid
         Dim presses = {New KeyEventArgs(Keys.Tab), New KeyEventArgs(Keys.Tab), New KeyEventArgs(Keys.Tab Or Keys.Shift)}
+        Dim current = ProgramHost.OnUi(Function() grid.CurrentCell)
         Dim visited = OnToolGrid(Function()
                                      ProgramHost.OnUi(Sub()
                                                           Form.GetMainTabs.SelectedTab = Form.GetHomeTab
                                                           grid.CurrentCell = Cell(0, StringTable.GetString327())
-                                                          Cell(0, Enable).Value = True
-                                                          Cell(3, Enable).Value = True
+                                                          For Each row As DataGridViewRow In grid.Rows
+                                                              row.Cells(Enable).Value = row.Index = 0 OrElse row.Index = 3
+                                                          Next
                                                       End Sub)
                                      Return presses.Select(Function(key)
                                                                ProgramHost.CallForm("MoveToNextCheckedRow", grid, key)
                                                                Return ProgramHost.OnUi(Function() grid.CurrentCell.RowIndex & grid.CurrentCell.OwningColumn.Name)
                                                            End Function).ToList()
                                  End Function)
+        ProgramHost.OnUi(Sub() grid.CurrentCell = current)
         Dim layer = StringTable.GetString326()
         Assert.Equal({3 & layer, 3 & layer, 0 & layer}, visited)
         Assert.Equal({True, False, True}, presses.Select(Function(k) k.Handled))
@@ -182,6 +187,7 @@ Public Class SettingsTabTests
         ProgramHost.OnUi(Sub()
                              Form.GetMainTabs.SelectedTab = Form.GetHomeTab
                              Form.GetWaveCheck.Checked = False
+                             Form.ModelSelector.Text = StringTable.GetString8()
                              Form.ModelSelector.Text = StringTable.GetString286()
                          End Sub)
         Dim basic = rowKeys()
@@ -216,7 +222,10 @@ Public Class SettingsTabTests
         Dim dxf = Path.Combine(ProgramHost.NewFolder(), Path.GetRandomFileName() & StringTable.GetString366())
         Dim contour = Function(x As Integer) String.Join(vbLf, {"0", "LWPOLYLINE", "8", "0", "70", "1", "10", x, "20", "0", "10", x + 50, "20", "0", "10", x + 50, "20", "40", "10", x, "20", "40"})
         File.WriteAllText(dxf, String.Join(vbLf, {"0", "SECTION", "2", "ENTITIES", contour(0), contour(100), "0", "ENDSEC", "0", "EOF"}))
-        ProgramHost.OnUi(Sub() Form.ModelSelector.Text = StringTable.GetString284())
+        ProgramHost.OnUi(Sub()
+                             Form.ModelSelector.Text = StringTable.GetString8()
+                             Form.ModelSelector.Text = StringTable.GetString284()
+                         End Sub)
         WhenShown(Function(f) f.Text = StringTable.GetString1141(),
                   Sub(f)
                       AllControls(f).OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = dxf
