@@ -23,7 +23,7 @@ Public Class ModelRoutineTests
         Dim added As New List(Of DataGridViewRow), kept As New Dictionary(Of DataGridViewRow, Object)
         ProgramHost.OnUi(Sub()
                              ' A model chosen anew rebuilds its rows, as the wave box's last state does not carry over.
-                             form.ModelSelector.Text = StringTable.GetString8() : form.GetWaveCheck.Checked = False
+                             form.ModelSelector.SelectedIndex = -1 : form.GetWaveCheck.Checked = False
                              form.ModelSelector.Text = model
                              form.SourceFilePath = If(source, StringTable.GetString8())
                              form.PartWidthTextBox.Text = "600" : form.PartLength.Text = "800" : form.PlateThickness.Text = "18"

@@ -187,7 +187,7 @@ Public Class SettingsTabTests
         ProgramHost.OnUi(Sub()
                              Form.GetMainTabs.SelectedTab = Form.GetHomeTab
                              Form.GetWaveCheck.Checked = False
-                             Form.ModelSelector.Text = StringTable.GetString8()
+                             Form.ModelSelector.SelectedIndex = -1
                              Form.ModelSelector.Text = StringTable.GetString286()
                          End Sub)
         Dim basic = rowKeys()
@@ -223,7 +223,7 @@ Public Class SettingsTabTests
         Dim contour = Function(x As Integer) String.Join(vbLf, {"0", "LWPOLYLINE", "8", "0", "70", "1", "10", x, "20", "0", "10", x + 50, "20", "0", "10", x + 50, "20", "40", "10", x, "20", "40"})
         File.WriteAllText(dxf, String.Join(vbLf, {"0", "SECTION", "2", "ENTITIES", contour(0), contour(100), "0", "ENDSEC", "0", "EOF"}))
         ProgramHost.OnUi(Sub()
-                             Form.ModelSelector.Text = StringTable.GetString8()
+                             Form.ModelSelector.SelectedIndex = -1
                              Form.ModelSelector.Text = StringTable.GetString284()
                          End Sub)
         WhenShown(Function(f) f.Text = StringTable.GetString1141(),
