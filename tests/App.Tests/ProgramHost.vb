@@ -67,7 +67,17 @@ Public NotInheritable Class ProgramHost
         AddHandler answering.Tick, AddressOf AnswerMessageBoxes
         answering.Start()
         AddHandler _form.Shown, Sub() _ready.Set()
+        ' The run ends the program's message loop before its domain unloads or the process exits.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf EndProgram
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf EndProgram
         Application.Run(_form)
+    End Sub
+
+    Private Shared Sub EndProgram(sender As Object, e As EventArgs)
+        Try
+            _form.BeginInvoke(New Action(AddressOf Application.ExitThread))
+        Catch ex As InvalidOperationException
+        End Try
     End Sub
 
     Private Shared Sub AnswerMessageBoxes(sender As Object, e As EventArgs)
