@@ -137,11 +137,11 @@ Public Class ModelRoutineTests
     Public Sub Model104CutsFullLengthLinesInsetPocketAndImportedContours()
         Dim source = IO.Path.Combine(ProgramHost.NewFolder(), "contours.dxf")
         IO.File.WriteAllText(source, String.Join(vbLf, {"0", "SECTION", "2", "ENTITIES", "0", "LWPOLYLINE", "8", "0", "70", "1", "10", "0", "20", "0", "10", "100", "20", "0", "10", "100", "20", "50", "10", "0", "20", "50", "0", "LWPOLYLINE", "8", "0", "70", "1", "10", "200", "20", "0", "10", "300", "20", "0", "10", "300", "20", "50", "10", "200", "20", "50", "0", "ENDSEC", "0", "EOF"}))
-        Dim job = RunModel(StringTable.GetString290(), {({StringTable.GetString317(), "Freze_6", Contour}), ({StringTable.GetString985(), "Freze_12", Pocket}), ({StringTable.GetString364(), "Matkap_8", Contour})}, {StringTable.GetString346(), "10", StringTable.GetString870(), "20"}, source:=source)
+        Dim job = RunModel(StringTable.GetString290(), {({StringTable.GetString317(), "Freze_6", Contour}), ({StringTable.GetString985(), "Freze_12", Pocket}), ({StringTable.GetString365() & 1, "Matkap_8", Contour}), ({StringTable.GetString365() & 2, "Matkap_8", Contour})}, {StringTable.GetString346(), "10", StringTable.GetString870(), "20"}, source:=source)
         Assert.Empty(BottomPockets(job.Bottom))
         Assert.Equal({({63.0, 0.0, 63.0, 800.0}), ({0.0, 63.0, 600.0, 63.0}), ({537.0, 0.0, 537.0, 800.0}), ({0.0, 737.0, 600.0, 737.0})}, Boxes(job.Main, 6))
         Assert.Equal({76.0, 76.0, 524.0, 724.0}, Box(Assert.Single(CutBy(job.Main, 12))))
-        ' Both contours of the drawing, centred on the bottom margin, profiled inside.
+        ' Both contours of the drawing, each on its page row, centred on the bottom margin, profiled inside.
         Assert.Equal({({154.0, 54.0, 246.0, 96.0}), ({354.0, 54.0, 446.0, 96.0})}, Boxes(job.Main, 8))
         AssertSizingCut(job.Main)
     End Sub
