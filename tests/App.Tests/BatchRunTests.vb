@@ -80,16 +80,18 @@ Public Class BatchRunTests
     Public Sub SaveUnderACustomerTestRunsTheJobAndKeepsItInTheCustomersRecords()
         Dim form = ProgramHost.Form
         Dim customer = "Test Müşteri " & Guid.NewGuid().ToString("N")
-        File.Delete(DrawingOf("Deneme"))
+        ' The test run names its drawing from the job's title, as the batch does without a number.
+        Dim title = TitleNormalizer.ResolveName(StringTable.GetString284())
+        File.Delete(DrawingOf(title))
         ProgramHost.OnUi(Sub()
                              FillJob(form, "600", "800", "1")
-                             AppState.Log.Clear().Append("Deneme")
+                             AppState.Log.Clear()
                              form.CustomerSelector.Text = StringTable.GetString8()
                              form.SaveCustomerButton.PerformClick()
                          End Sub)
         ' Without a customer name the job is run but not kept.
         Assert.Equal({Messages.Text45}, ProgramHost.Messages)
-        Assert.True(File.Exists(DrawingOf("Deneme")))
+        Assert.True(File.Exists(DrawingOf(title)))
         Assert.True(AppState.RouterApp.Visible AndAlso Not AppState.RouterApp.DisableUndo)
 
         ProgramHost.OnUi(Sub()
@@ -100,8 +102,8 @@ Public Class BatchRunTests
                          End Sub)
         Dim records = JobStore.LoadCustomerList(customer)
         Assert.Equal({"800", "900"}, records.Select(Function(r) r(form.PartLength.Name)))
-        Assert.Equal(TitleNormalizer.ToSafeFileName("Deneme"), records(0)(StringTable.GetString82()))
-        Assert.Contains(TitleNormalizer.ToSafeFileName(customer), ProgramHost.OnUi(Function() form.CustomerSelector.Items.Cast(Of String)().ToList()))
+        Assert.Equal(TitleNormalizer.ToSafeFileName(title), records(0)(StringTable.GetString82()))
+        Assert.Contains(customer, ProgramHost.OnUi(Function() form.CustomerSelector.Items.Cast(Of String)().ToList()))
         File.Delete(JobStore.CustomerFile(customer))
     End Sub
 

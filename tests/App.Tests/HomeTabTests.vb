@@ -85,7 +85,7 @@ Public Class HomeTabTests
     <Fact>
     Public Sub DeleteAndClearTakeJobsOffTheQueueOnlyWhenConfirmed()
         ProgramHost.OnUi(Sub()
-                             NewPart("300", "500", "1")
+                             NewPart("300", "500", "1", StringTable.GetString284())
                              form.AddButton.PerformClick()
                              form.PartLength.Text = "700"
                              form.AddButton.PerformClick()
@@ -94,9 +94,12 @@ Public Class HomeTabTests
         ProgramHost.Answers.Enqueue(DialogResult.No)
         ProgramHost.CallForm("DeleteSelectedJob", form.DeleteMenuItem, EventArgs.Empty)
         Assert.Equal(2, Queue().Count)
+        Dim title = Queue()(0)(StringTable.GetString93())
         ProgramHost.Answers.Enqueue(DialogResult.Yes)
         ProgramHost.CallForm("DeleteSelectedJob", form.DeleteMenuItem, EventArgs.Empty)
         Assert.Equal("700", Queue().Single()(StringTable.GetString182()))
+        ' The log names the deleted job by its title.
+        Assert.Contains(String.Format(StringTable.GetString1058(), title, 1), File.ReadAllText(AppState.LogFile))
 
         ProgramHost.Answers.Enqueue(DialogResult.Yes)
         ProgramHost.CallForm("DeleteAllJobs", form.ClearMenuItem, EventArgs.Empty)
@@ -119,6 +122,12 @@ Public Class HomeTabTests
         Assert.Equal({StringTable.GetString68(), StringTable.GetString47()}, Queue().Select(Function(j) j(StringTable.GetString916())))
         Assert.Equal(Color.Brown, ProgramHost.OnUi(Function() form.ListView1.Items(0).ForeColor))
         Assert.NotEqual(Color.Brown, ProgramHost.OnUi(Function() form.ListView1.Items(1).ForeColor))
+        ' The saved settings come back as the start applies them.
+        ProgramHost.OnUi(Sub()
+                             form.MiniCount.Value = 0
+                             JobStore.ApplySettings(form)
+                         End Sub)
+        Assert.Equal(2000D, ProgramHost.OnUi(Function() form.MiniCount.Value))
         ProgramHost.OnUi(Sub() form.MiniCount.Value = 0)
     End Sub
 
@@ -127,8 +136,9 @@ Public Class HomeTabTests
         ProgramHost.OnUi(Sub()
                              NewPart("300", "500", "1")
                              form.HandleEnabled.Checked = True
+                             form.BottomSurface.Checked = True
                          End Sub)
-        Assert.True(ProgramHost.OnUi(Function() form.HandleGroup.Visible))
+        Assert.True(ProgramHost.OnUi(Function() form.HandleGroup.Visible AndAlso form.BottomGroup.Visible))
         ' A typed type is kept; a blank one becomes the shape a blank type is cut as.
         ProgramHost.OnUi(Sub() form.HandleTypeSelector.Text = StringTable.GetString122())
         Assert.Equal(StringTable.GetString122(), ProgramHost.OnUi(Function() form.HandleTypeSelector.Text))

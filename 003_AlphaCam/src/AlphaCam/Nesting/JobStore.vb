@@ -74,14 +74,8 @@ Public Class JobStore
         For Each control As Control In JobControls(form)
             If TypeOf control Is DataGridView Then
                 ReadGrid(DirectCast(control, DataGridView), values)
-            ElseIf TypeOf control Is CheckBox Then
-                values(control.Name) = DirectCast(control, CheckBox).Checked.ToString()
-            ElseIf TypeOf control Is RadioButton Then
-                values(control.Name) = DirectCast(control, RadioButton).Checked.ToString()
-            ElseIf TypeOf control Is NumericUpDown Then
-                values(control.Name) = DirectCast(control, NumericUpDown).Value.ToString()
             Else
-                values(control.Name) = control.Text
+                values(control.Name) = ReadControl(control)
             End If
         Next
 
@@ -165,6 +159,8 @@ Public Class JobStore
         Dim record As Dictionary(Of String, String) = ReadFormValues(form)
         record(StringTable.GetString96()) = DateTime.Now.ToString()
 
+        ' The record viewer's delete names the design by this key.
+        record("technic_type_name") = record(StringTable.GetString93())
         Dim drawingName As String = TitleNormalizer.ToSafeFileName(AppState.Log.ToString())
         If Not String.IsNullOrWhiteSpace(drawingName) Then record(StringTable.GetString82()) = drawingName
 
@@ -204,8 +200,37 @@ Public Class JobStore
         settings(form.OrderQuantityTextBox.Name) = ColumnNumber(form.OrderQuantityTextBox.Text).ToString()
         settings(form.OrderModelNameTextBox.Name) = ColumnNumber(form.OrderModelNameTextBox.Text).ToString()
 
-        EnsureFolder(AppState.ConfigFile)
-        IO.File.WriteAllLines(AppState.ConfigFile, settings.Select(Function(pair) pair.Key & StringTable.GetString772() & pair.Value))
+        WriteSettings(settings)
+    End Sub
+
+    ''' <summary>
+    ''' Stores the Settings tab in the settings file, in the same way as the CSV panel: every
+    ''' control tagged GetString1252, GetString1306 or GetString1186, by Name.
+    ''' </summary>
+    Public Shared Sub SaveSettings(form As MainForm)
+        If form Is Nothing Then Return
+
+        Dim settings As Dictionary(Of String, String) = ParsePairs(ReadLines(AppState.ConfigFile))
+        For Each control As Control In TaggedControls(form, SettingTags())
+            settings(control.Name) = ReadControl(control)
+        Next
+        WriteSettings(settings)
+    End Sub
+
+    ''' <summary>
+    ''' Sets the Settings tab from the settings file. Controls without a stored value keep theirs,
+    ''' and a list keeps its choice when it no longer offers the stored one.
+    ''' </summary>
+    Public Shared Sub ApplySettings(form As MainForm)
+        If form Is Nothing Then Return
+
+        Dim settings As Dictionary(Of String, String) = ParsePairs(ReadLines(AppState.ConfigFile))
+        Dim value As String = Nothing
+        For Each control As Control In TaggedControls(form, SettingTags())
+            If Not settings.TryGetValue(control.Name, value) Then Continue For
+            If TypeOf control Is ComboBox AndAlso DirectCast(control, ComboBox).FindStringExact(value) < 0 Then Continue For
+            WriteControl(control, value)
+        Next
     End Sub
 
     ''' <summary>
@@ -232,11 +257,12 @@ Public Class JobStore
     End Sub
 
     ''' <summary>
-    ''' The record file of a customer: the name made file-safe, with the extension of the
-    ''' GetString955 pattern that MainForm.LoadFileList lists.
+    ''' The record file of a customer: the name as typed, with only the characters a file name
+    ''' cannot hold replaced, and the extension of the GetString955 pattern that
+    ''' MainForm.LoadFileList lists, so the list shows the name back as typed.
     ''' </summary>
     Friend Shared Function CustomerFile(customerName As String) As String
-        Return IO.Path.Combine(BackupName, TitleNormalizer.ToSafeFileName(customerName) & IO.Path.GetExtension(StringTable.GetString955()))
+        Return IO.Path.Combine(BackupName, String.Join("_", customerName.Trim().Split(IO.Path.GetInvalidFileNameChars())) & IO.Path.GetExtension(StringTable.GetString955()))
     End Function
 
     ''' <summary>
@@ -250,6 +276,11 @@ Public Class JobStore
 
         EnsureFolder(path)
         IO.File.WriteAllLines(path, lines)
+    End Sub
+
+    Private Shared Sub WriteSettings(settings As Dictionary(Of String, String))
+        EnsureFolder(AppState.ConfigFile)
+        IO.File.WriteAllLines(AppState.ConfigFile, settings.Select(Function(pair) pair.Key & StringTable.GetString772() & pair.Value))
     End Sub
 
     Private Shared Function JobLines(job As Dictionary(Of String, String)) As List(Of String)
@@ -312,21 +343,41 @@ Public Class JobStore
     End Sub
 
     ''' <summary>
-    ''' Every control under the form whose Tag marks it as a job input. Grids are returned but not
+    ''' Every control under the form whose Tag marks it as a job input.
+    ''' </summary>
+    Private Shared Function JobControls(form As MainForm) As IEnumerable(Of Control)
+        Return TaggedControls(form, {StringTable.GetString1140(), StringTable.GetString1201(), StringTable.GetString1337(), StringTable.GetString1181()})
+    End Function
+
+    Private Shared Function SettingTags() As String()
+        Return {StringTable.GetString1252(), StringTable.GetString1306(), StringTable.GetString1186()}
+    End Function
+
+    ''' <summary>
+    ''' Every named control under the form whose Tag is one of tags. Grids are returned but not
     ''' searched, since their children are only editing and overlay controls.
     ''' </summary>
-    Private Shared Iterator Function JobControls(form As MainForm) As IEnumerable(Of Control)
-        Dim jobTags() As String = {StringTable.GetString1140(), StringTable.GetString1201(), StringTable.GetString1337(), StringTable.GetString1181()}
+    Private Shared Iterator Function TaggedControls(form As MainForm, tags() As String) As IEnumerable(Of Control)
         Dim pending As New Stack(Of Control)
         pending.Push(form)
 
         While pending.Count > 0
             For Each child As Control In pending.Pop().Controls
                 Dim tag As String = TryCast(child.Tag, String)
-                If Not String.IsNullOrEmpty(child.Name) AndAlso Not String.IsNullOrEmpty(tag) AndAlso jobTags.Contains(tag) Then Yield child
+                If Not String.IsNullOrEmpty(child.Name) AndAlso Not String.IsNullOrEmpty(tag) AndAlso tags.Contains(tag) Then Yield child
                 If Not TypeOf child Is DataGridView Then pending.Push(child)
             Next
         End While
+    End Function
+
+    ''' <summary>
+    ''' Check boxes and radio buttons give True or False, other controls their value as text.
+    ''' </summary>
+    Private Shared Function ReadControl(control As Control) As String
+        If TypeOf control Is CheckBox Then Return DirectCast(control, CheckBox).Checked.ToString()
+        If TypeOf control Is RadioButton Then Return DirectCast(control, RadioButton).Checked.ToString()
+        If TypeOf control Is NumericUpDown Then Return DirectCast(control, NumericUpDown).Value.ToString()
+        Return control.Text
     End Function
 
     Private Shared Sub WriteControl(control As Control, value As String)

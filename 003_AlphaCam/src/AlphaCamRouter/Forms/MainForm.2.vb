@@ -334,7 +334,7 @@ Partial Public Class MainForm
 
         Dim job As Dictionary(Of String, String) = jobs.Item(index)
 
-        Dim jobName As String = If(job.ContainsKey(StringTable.GetString80), job(StringTable.GetString80), StringTable.GetString1052)
+        Dim jobName As String = If(job.ContainsKey(StringTable.GetString93), job(StringTable.GetString93), StringTable.GetString1052)
         LogQueue.WriteLogEntry(StringTable.GetString1053, String.Format(StringTable.GetString1054, jobName, index + 1), False)
         LogQueue.WriteLogEntry(StringTable.GetString1053, String.Format(StringTable.GetString1054, jobName, index + 1), False)
 
@@ -374,7 +374,7 @@ Partial Public Class MainForm
             If index < jobs.Count Then
 
                 Dim job As Dictionary(Of String, String) = jobs.Item(index)
-                Dim jobName As String = If(job.ContainsKey(StringTable.GetString80), job.Item(StringTable.GetString80), StringTable.GetString1052)
+                Dim jobName As String = If(job.ContainsKey(StringTable.GetString93), job.Item(StringTable.GetString93), StringTable.GetString1052)
                 LogQueue.WriteLogEntry(StringTable.GetString1057, String.Format(StringTable.GetString1058, jobName, index + 1), False)
 
                 LogQueue.WriteLogEntry(StringTable.GetString1057, String.Format(StringTable.GetString1058, jobName, index + 1), True)
@@ -418,7 +418,7 @@ Partial Public Class MainForm
 
             Try
                 Dim job As Dictionary(Of String, String) = jobs.Item(index)
-                Dim jobName As String = If(job.ContainsKey(StringTable.GetString80), job.Item(StringTable.GetString80), StringTable.GetString81)
+                Dim jobName As String = If(job.ContainsKey(StringTable.GetString93), job.Item(StringTable.GetString93), StringTable.GetString81)
                 LogQueue.WriteLogEntry(StringTable.GetString1061, StringTable.GetString1062 & jobName, False)
             Catch ex As Exception
 
@@ -496,6 +496,7 @@ Partial Public Class MainForm
 
 
     Private Sub SaveAndRefreshJobs(ByVal sender As Object, ByVal e As EventArgs)
+        JobStore.SaveSettings(Me)
         SaveJobFile()
         RefreshJobList()
     End Sub

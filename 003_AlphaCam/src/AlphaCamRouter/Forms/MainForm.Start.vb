@@ -72,8 +72,9 @@ Partial Public Class MainForm
         AddHandler CsvFilesComboBox.SelectedIndexChanged, AddressOf OnFileSelected
         ' The selector has no items, so its type is typed: the text change is the type change.
         AddHandler HandleTypeSelector.TextChanged, AddressOf RefreshFolderFromText
-        ' The handle fields show while the handle is on.
+        ' The handle fields show while the handle is on, the hinge fields while the bottom face is.
         AddHandler HandleEnabled.CheckedChanged, Sub() HandleGroup.Visible = HandleEnabled.Checked
+        AddHandler BottomSurface.CheckedChanged, Sub() BottomGroup.Visible = BottomSurface.Checked
         AddHandler SmallPartCheckBox.CheckedChanged, AddressOf UpdateOptionControls
         AddHandler ModelSelector.TextChanged, AddressOf OnModelChanged
         AddHandler GetWaveCheck.CheckedChanged, AddressOf OnSourceChanged
@@ -120,6 +121,9 @@ Partial Public Class MainForm
         BuildMainGrid()
         BuildSecondaryGrid()
         LoadFileLists()
+        ' The stored settings go in once the tool lists are filled, before anything reads them.
+        JobStore.ApplySettings(Me)
+        UpdateOptionControls(Me, EventArgs.Empty)
         CreateButtons()
         ToggleButtonColumn(False)
         If ModelSelector.Items.Count = 0 Then ModelSelector.Items.AddRange(TitleNormalizer.GetAliases())
@@ -161,6 +165,8 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub RunCurrentJob(ByVal sender As Object, ByVal e As EventArgs)
         If Not ValidateAll() Then Return
+        ' Named as the batch names a job's drawing, from the job's title, without a batch number.
+        AppState.Log.Clear().Append(TitleNormalizer.ResolveName(ModelSelector.Text))
         Using BeginProgress()
             ProcessJob(TitleNormalizer.ExpandShortCode(ModelSelector.Text))
         End Using
