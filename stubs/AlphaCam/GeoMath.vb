@@ -225,8 +225,10 @@ Namespace AlphaCamHost
                 result.Add(shifted(edgeCount - 1)(1))
             End If
             If closed Then
-                ' An inward offset larger than the shape turns it inside out: nothing is left.
-                If Math.Sign(SignedArea(result)) <> Math.Sign(SignedArea(clean)) Then Return Nothing
+                ' An inward offset larger than the shape turns it inside out: nothing is left. Nor is
+                ' anything left of a shape too large for its area to be a number.
+                Dim before = SignedArea(clean), after = SignedArea(result)
+                If Double.IsNaN(before) OrElse Double.IsNaN(after) OrElse Math.Sign(after) <> Math.Sign(before) Then Return Nothing
             End If
             Return Lines(result, closed)
         End Function
