@@ -256,7 +256,8 @@ Namespace AlphaCamHost
 
         ''' <summary>
         ''' (paths, attributeName, value, option, tolerance): splits the paths where they cross each
-        ''' other and sets the attribute to value on every piece. Pieces replace their path.
+        ''' other and sets the attribute to value on every piece. Pieces replace their path: they take
+        ''' its place in the drawing, in order along it.
         ''' </summary>
         Public Shared Function SplitAndTag(app As AlphaCAMRouter.AppClass, args As Object()) As Object
             Dim list = TryCast(Arg(args, 0), PathList)
@@ -290,11 +291,13 @@ Namespace AlphaCamHost
                     If m - bounds.Last() > tol Then bounds.Add(m)
                 Next
                 bounds.Add(total)
+                Dim at = If(p.Owner Is Nothing, -1, p.Owner.Geos.IndexOf(p))
                 For i = 0 To bounds.Count - 2
                     Dim piece = p.Duplicate()
                     piece.Segs = Geo.Lines(PathItem.SubRun(pts, bounds(i), bounds(i + 1)), False)
                     piece.Attrs(attrName) = attrValue
                     p.Owner?.AddPath(piece)
+                    If at >= 0 Then p.Owner.Geos.Remove(piece) : p.Owner.Geos.Insert(at + 1 + i, piece)
                 Next
                 p.Delete()
             Next

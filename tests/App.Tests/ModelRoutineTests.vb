@@ -125,9 +125,11 @@ Public Class ModelRoutineTests
 
     <Fact>
     Public Sub Model103CutsWavesInsideTheInnerAreaAndInnerPocket()
-        Dim job = RunModel(StringTable.GetString288(), {({StringTable.GetString317(), "Freze_6", Contour}), ({StringTable.GetString345(), "Freze_12", Pocket})}, {StringTable.GetString876(), "2", StringTable.GetString348(), "40"})
+        Dim job = RunModel(StringTable.GetString288(), {({StringTable.GetString317(), "Freze_6", Contour}), ({StringTable.GetString345(), "Freze_12", Pocket})}, {StringTable.GetString876(), "4", StringTable.GetString348(), "40"})
         Assert.NotEmpty(BottomPockets(job.Bottom))
-        Assert.NotEmpty(CutBy(job.Main, 6))
+        ' Seven waves 40 apart rise from the bottom edge: the first alone, the next six joined at the
+        ' bottom in pairs; the right wave is closed by the right edge.
+        Assert.Equal({49.2, 112.2, 192.2, 272.2, 428.0}, Boxes(job.Main, 6).Select(Function(b) b(0)).OrderBy(Function(x) x))
         Assert.All(Boxes(job.Main, 6), Sub(b) Assert.True(b(0) >= 44 AndAlso b(2) <= 556 AndAlso b(1) >= 44 AndAlso b(3) <= 756))
         Assert.Equal({56.0, 56.0, 544.0, 744.0}, Box(Assert.Single(CutBy(job.Main, 12))))
         AssertSizingCut(job.Main)
