@@ -20,11 +20,11 @@ Public Class ModelRoutineTests
     ''' </summary>
     Friend Shared Function RunModel(model As String, rows As String()(), Optional params As String() = Nothing, Optional handle As Boolean = False, Optional source As String = Nothing) As (Main As Cam.Drawing, Bottom As Cam.Drawing)
         Dim form = ProgramHost.Form
-        Dim added As New List(Of DataGridViewRow), kept As New Dictionary(Of DataGridViewRow, Object)
         ProgramHost.OnUi(Sub()
                              ' A model chosen anew rebuilds its rows, as the wave box's last state does not carry over.
                              form.ModelSelector.SelectedIndex = -1 : form.GetWaveCheck.Checked = False
                              form.ModelSelector.Text = model
+                             form.GetMainTabs.SelectedTab = form.GetHomeTab
                              form.SourceFilePath = If(source, StringTable.GetString8())
                              form.PartWidthTextBox.Text = "600" : form.PartLength.Text = "800" : form.PlateThickness.Text = "18"
                              form.PartSide.Text = "50" : form.PartTop.Text = "50" : form.PartBottom.Text = "50"
@@ -35,8 +35,11 @@ Public Class ModelRoutineTests
                              form.GetSizingGrid.Rows(0).SetValues(True, StringTable.GetString256(), "Freze_10", StringTable.GetString1159(), Contour, "0", "3000", "18", "1")
                              For i = 0 To If(params Is Nothing, -1, params.Length - 1) Step 2
                                  Dim key = params(i)
-                                 Dim row = form.ParameterGrid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) key.Equals(r.Cells(0).Value))
-                                 If row Is Nothing Then added.Add(form.ParameterGrid.Rows(form.ParameterGrid.Rows.Add(key, params(i + 1)))) Else kept.Add(row, row.Cells(1).Value) : row.Cells(1).Value = params(i + 1)
+                                 ' Typed into the value cell of the model's own row.
+                                 form.ParameterGrid.CurrentCell = form.ParameterGrid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) key.Equals(r.Cells(0).Value)).Cells(1)
+                                 form.ParameterGrid.BeginEdit(True)
+                                 form.ParameterGrid.EditingControl.Text = params(i + 1)
+                                 form.ParameterGrid.EndEdit()
                              Next
                              form.BottomSurface.Checked = True
                              form.HingeSelector.Text = StringTable.GetString53() : form.HingeCount.Text = "3"
@@ -52,10 +55,8 @@ Public Class ModelRoutineTests
                              Try
                                  form.ProcessJob(TitleNormalizer.ExpandShortCode(form.ModelSelector.Text))
                              Finally
-                                 added.ForEach(Sub(r) form.ParameterGrid.Rows.Remove(r))
-                                 For Each pair In kept
-                                     pair.Key.Cells(1).Value = pair.Value
-                                 Next
+                                 ' Chosen anew, the model's rows take their defaults back.
+                                 form.ModelSelector.SelectedIndex = -1 : form.ModelSelector.Text = model
                              End Try
                          End Sub)
         Dim mainFile = IO.Path.Combine(AppState.DataFolder, model & StringTable.GetString281())
@@ -97,6 +98,31 @@ Public Class ModelRoutineTests
     Private Shared Function Boxes(drawing As Cam.Drawing, diameter As Double) As List(Of Double())
         Return CutBy(drawing, diameter).Select(AddressOf Box).ToList()
     End Function
+
+    <Fact>
+    Public Sub ChoosingAnotherModelReplacesTheRowsAndAnOpenedJobBringsItsOwnBack()
+        Dim form = ProgramHost.Form
+        Dim keys = Function() form.ParameterGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+        Dim prefix = form.ParameterGrid.Name & StringTable.GetString824()
+        Dim shown = ProgramHost.OnUi(Function()
+                                         form.ModelSelector.SelectedIndex = -1
+                                         form.ModelSelector.Text = StringTable.GetString296()
+                                         form.ParameterGrid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) StringTable.GetString351().Equals(r.Cells(0).Value)).Cells(1).Value = "2"
+                                         Dim job = JobStore.ReadFormValues(form)
+                                         Dim oval = keys()
+                                         form.ModelSelector.Text = StringTable.GetString294()
+                                         Dim lake = keys()
+                                         JobStore.ApplyJobToForm(form, job)
+                                         Return (Job:=job, Oval:=oval, Lake:=lake, Opened:=keys(), Rows:=CamUtilities.LookupGridValue(StringTable.GetString351()))
+                                     End Function)
+        Assert.Contains(StringTable.GetString878(), shown.Oval)
+        Assert.Contains(StringTable.GetString986(), shown.Lake)
+        Assert.DoesNotContain(StringTable.GetString351(), shown.Lake)
+        ' The job holds the rows of its model only, and opened it shows them with its values.
+        Assert.Equal(shown.Oval.Where(Function(k) k <> StringTable.GetString8()), shown.Job.Keys.Where(Function(k) k.StartsWith(prefix)).Select(Function(k) k.Substring(prefix.Length)))
+        Assert.Equal(shown.Oval, shown.Opened)
+        Assert.Equal("2", shown.Rows)
+    End Sub
 
     <Fact>
     Public Sub Model101CutsBottomBandInnerOutlineAndInsetPocket()

@@ -519,8 +519,12 @@ Partial Public Class MainForm
 
     Private Sub ReloadGridRows()
         ' Both loaders clear the grid, which also removes the info row, so SyncInfoRow must run
-        ' afterwards to re-add it.
-        If GetWaveCheck().Checked Then
+        ' afterwards to re-add it. Only the wave model chooses between them; every other model
+        ' has its own set.
+        Dim key As String = TitleNormalizer.ExpandShortCode(If(ModelSelector.SelectedItem?.ToString(), ModelSelector.Text))
+        If key <> StringTable.GetString286() Then
+            LoadModelRows(key)
+        ElseIf GetWaveCheck().Checked Then
             LoadExtendedRows()
         Else
             LoadBasicRows()
@@ -596,6 +600,95 @@ Partial Public Class MainForm
         ParameterGrid.Rows.Add(StringTable.GetString968(), StringTable.GetString312())
         ParameterGrid.Rows.Add(StringTable.GetString969(), StringTable.GetString312())
         ParameterGrid.Rows.Add(StringTable.GetString970(), StringTable.GetString312())
+    End Sub
+
+    Private Sub LoadModelRows(ByVal key As String)
+        ParameterGrid.Rows.Clear()
+        ' One row per key that the model's routine reads from the grid, holding the default the
+        ' routine passes. Every routine draws the part rectangle, which reads GetString280. The
+        ' row and column keys of GetString288 are read for that model by
+        ' CamUtilities.ValidateSettings. A key that is not a model gets no rows.
+        If Not IsKnownKey(key) Then
+            Return
+        End If
+        ParameterGrid.Rows.Add(StringTable.GetString280(), StringTable.GetString47())
+        Select Case key
+            Case StringTable.GetString284()
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString881(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString870(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString874(), StringTable.GetString47())
+            Case StringTable.GetString288()
+                ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString876(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString348(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString351(), StringTable.GetString350())
+                ParameterGrid.Rows.Add(StringTable.GetString349(), StringTable.GetString352())
+            Case StringTable.GetString290(), StringTable.GetString292()
+                ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString870(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString874(), StringTable.GetString47())
+            Case StringTable.GetString294()
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString986(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString873(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString870(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString874(), StringTable.GetString47())
+            Case StringTable.GetString296()
+                ParameterGrid.Rows.Add(StringTable.GetString880(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString871(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString881(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString882(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString878(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString351(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString349(), StringTable.GetString47())
+            Case StringTable.GetString298()
+                ParameterGrid.Rows.Add(StringTable.GetString339(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString341(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString802(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString803(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString805(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString806(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+            Case StringTable.GetString300()
+                ParameterGrid.Rows.Add(StringTable.CachedString700(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString336(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString338(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString339(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString341(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString340(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString337(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.CachedString701(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.CachedString702(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+            Case StringTable.GetString302()
+                ParameterGrid.Rows.Add(StringTable.GetString334(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString335(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString336(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString337(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString338(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString339(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString341(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString340(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+            Case StringTable.GetString304()
+                ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString348(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString349(), StringTable.GetString350())
+                ParameterGrid.Rows.Add(StringTable.GetString351(), StringTable.GetString352())
+            Case StringTable.GetString306()
+                ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString356(), StringTable.GetString357())
+                ParameterGrid.Rows.Add(StringTable.GetString358(), StringTable.GetString359())
+                ParameterGrid.Rows.Add(StringTable.GetString360(), StringTable.GetString361())
+                ParameterGrid.Rows.Add(StringTable.GetString362(), StringTable.GetString363())
+                ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
+        End Select
     End Sub
 
 End Class

@@ -123,7 +123,8 @@ Partial Public Class MainForm
         CreateButtons()
         ToggleButtonColumn(False)
         If ModelSelector.Items.Count = 0 Then ModelSelector.Items.AddRange(TitleNormalizer.GetAliases())
-        RefreshForSelection()
+        ' The model shown at start gets its rows as a model chosen later does.
+        OnModelChanged(Me, EventArgs.Empty)
         LoadFileList()
         JobStore.ApplyImportSettings(Me)
         LoadCsvFileList()
@@ -169,7 +170,8 @@ Partial Public Class MainForm
     Private Sub OnModelChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' Only the model whose rows depend on the wave option offers it.
         GetWaveCheck.Visible = TitleNormalizer.ExpandShortCode(ModelSelector.Text) = StringTable.GetString286()
-        OnSourceChanged(sender, e)
+        ' The grid takes the rows of the model chosen.
+        ReloadGridRows()
         RefreshForSelection()
     End Sub
 
