@@ -607,7 +607,7 @@ Partial Public Class MainForm
         ' One row per key that the model's routine reads from the grid, holding the default the
         ' routine passes. Every routine draws the part rectangle, which reads GetString280. The
         ' row and column keys of GetString288 are read for that model by
-        ' CamUtilities.ValidateSettings. A key that is not a model gets no rows.
+        ' CamUtilities.ValidateSettings. A key that is not a model gets none of these rows.
         If Not IsKnownKey(key) Then
             Return
         End If
