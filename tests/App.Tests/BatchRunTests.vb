@@ -176,6 +176,8 @@ Public Class BatchRunTests
         Assert.Equal({"2", ngc(0), ngc(1)}, shown)
         Assert.False(File.Exists(ngc(1)))
         Assert.Single(JobStore.LoadCustomerList(customer))
+        ' The log names the deleted record's design.
+        Assert.Contains(String.Format(StringTable.GetString86(), customer, TitleNormalizer.ResolveName(StringTable.GetString284()), "Kayit2"), File.ReadAllText(AppState.LogFile))
 
         ' A double-click fills the form from the record and hands its NC file to the form's viewer.
         OnViewer(viewer, Sub(v, menu) GetType(RecordViewerForm).GetMethod("DataGridView1_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(v, {v.ListGrid, EventArgs.Empty}))
