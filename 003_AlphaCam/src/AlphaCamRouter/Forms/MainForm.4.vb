@@ -531,7 +531,7 @@ Partial Public Class MainForm
         End If
         ' Section rows are appended after the parameters, and the info row then goes after them.
         AddSectionRows()
-        If IsKnownKey(TitleNormalizer.ExpandShortCode(If(ModelSelector.SelectedItem?.ToString(), ModelSelector.Text))) Then
+        If IsKnownKey(key) Then
             SyncInfoRow()
         End If
     End Sub
