@@ -162,8 +162,11 @@ Public Class HomeTabTests
     Public Sub OrderFileImportsWithTheSavedCsvSettingsAndReportsARowWithoutModel()
         Dim folder = ProgramHost.NewFolder()
         Dim model = ProgramHost.OnUi(Function() form.ModelSelector.Items(5).ToString())
+        ' Models as they start when chosen: Düz Kapak, Desen Oyma, Kafes Oyma, Kare Desen, Oval Kapak.
+        Dim others = {StringTable.GetString285(), StringTable.GetString289(), StringTable.GetString305(), StringTable.GetString299(), StringTable.GetString297()}
         File.WriteAllLines(Path.Combine(folder, "order.csv"), {"1" & vbTab & "2", "500" & vbTab & "300" & vbTab & "2" & vbTab & model,
-                                                               "700" & vbTab & "400" & vbTab & vbTab & model, "650" & vbTab & "450" & vbTab & "1" & vbTab})
+                                                               "700" & vbTab & "400" & vbTab & vbTab & model, "650" & vbTab & "450" & vbTab & "1" & vbTab}.
+                                                               Concat(others.Select(Function(m) "800" & vbTab & "600" & vbTab & "1" & vbTab & m)).Concat({"800" & vbTab & "600" & vbTab & "1" & vbTab & "x"}))
         ProgramHost.CallForm("LoadSettingsIntoForm", form.CsvSettingsButton, EventArgs.Empty)
         ProgramHost.OnUi(Sub()
                              form.CsvFolderTextBox.Text = folder
@@ -190,9 +193,9 @@ Public Class HomeTabTests
                              form.CsvFilesComboBox.SelectedItem = "order.csv"
                          End Sub)
         ProgramHost.CallForm("ImportSelectedFile")
-        Assert.Equal(StringTable.GetString1075() & String.Format(StringTable.GetString1071(), 3), ProgramHost.Messages.Single())
+        Assert.Equal(StringTable.GetString1075() & String.Format(StringTable.GetString1071(), 3) & StringTable.CachedString617() & String.Format(StringTable.GetString1072(), 9, "x"), ProgramHost.Messages.Single())
         Dim jobs = Queue()
-        Assert.Equal(2, jobs.Count)
+        Assert.Equal(others, jobs.Skip(2).Select(Function(j) j(StringTable.GetString94())))
         Assert.Equal({"300", "500", "2", model}, {jobs(0)(StringTable.GetString181()), jobs(0)(StringTable.GetString182()), jobs(0)(StringTable.GetString775()), jobs(0)(StringTable.GetString94())})
         Assert.Equal({"400", "700", StringTable.GetString68()}, {jobs(1)(StringTable.GetString181()), jobs(1)(StringTable.GetString182()), jobs(1)(StringTable.GetString775())})
         ' A new save leaves no file name in the box, which opening the list would pick and import again.

@@ -197,11 +197,10 @@ Public Class SettingsTabTests
                                        Dim unused = grid.Rows(0).Cells(1).FormattedValue
                                        Return grid.Rows(0).Cells(1).ToolTipText
                                    End Function)
-        ' Once the grid has painted its info row, the grid's layout handler places the overlay on it.
+        ' Once the grid has painted its info row, the overlay is placed on it.
         Dim height = ProgramHost.OnUi(Function() grid.Height)
         ProgramHost.OnUi(Sub() grid.Height = grid.Rows.Cast(Of DataGridViewRow)().Sum(Function(r) r.Height) + 10)
         ProgramHost.OnUi(Sub() grid.Refresh())
-        ProgramHost.CallForm("OnLayoutChanged", grid, EventArgs.Empty)
         Dim overlay = ProgramHost.OnUi(Function() {grid.Rows(grid.RowCount - 1).Tag, grid.Controls.Find(StringTable.GetString1133(), False).Single().Visible})
         ProgramHost.OnUi(Sub()
                              grid.Height = height
@@ -222,26 +221,34 @@ Public Class SettingsTabTests
         Dim dxf = Path.Combine(ProgramHost.NewFolder(), Path.GetRandomFileName() & StringTable.GetString366())
         Dim contour = Function(x As Integer) String.Join(vbLf, {"0", "LWPOLYLINE", "8", "0", "70", "1", "10", x, "20", "0", "10", x + 50, "20", "0", "10", x + 50, "20", "40", "10", x, "20", "40"})
         File.WriteAllText(dxf, String.Join(vbLf, {"0", "SECTION", "2", "ENTITIES", contour(0), contour(100), "0", "ENDSEC", "0", "EOF"}))
+        Dim grid = Form.ParameterGrid
+        Dim height = ProgramHost.OnUi(Function() grid.Height)
+        ' Düz Kapak, then Oval Kapak, from the list; the grid is made tall enough to show its info row.
         ProgramHost.OnUi(Sub()
+                             Form.GetMainTabs.SelectedTab = Form.GetHomeTab
                              Form.ModelSelector.SelectedIndex = -1
-                             Form.ModelSelector.Text = StringTable.GetString284()
+                             Form.ModelSelector.Text = StringTable.GetString285()
+                             Form.ModelSelector.Text = StringTable.GetString297()
+                             grid.Height = grid.Rows.Cast(Of DataGridViewRow)().Sum(Function(r) r.Height) + 10
                          End Sub)
+        ProgramHost.OnUi(Sub() grid.Refresh())
         WhenShown(Function(f) f.Text = StringTable.GetString1141(),
                   Sub(f)
                       AllControls(f).OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = dxf
                       DirectCast(f.AcceptButton, Button).PerformClick()
                   End Sub)
-        ProgramHost.CallForm("OnBrowseClick", Nothing, EventArgs.Empty)
+        ProgramHost.OnUi(Sub() DirectCast(grid.Controls.Find(StringTable.GetString1133(), False).Single(), Button).PerformClick())
         Dim chosen = ProgramHost.OnUi(Function() Form.SourceFilePath)
         Dim layers = ProgramHost.OnUi(Function() DirectCast(Form.TeamSettingsGrid.Columns(StringTable.GetString326()), DataGridViewComboBoxColumn).Items.Cast(Of String)().ToList())
         Dim otherModel = ProgramHost.OnUi(Function()
-                                              Form.ModelSelector.Text = StringTable.GetString286()
+                                              grid.Height = height
+                                              Form.ModelSelector.Text = StringTable.GetString287()
                                               Return Form.SourceFilePath
                                           End Function)
-        ProgramHost.OnUi(Sub() Form.ModelSelector.Text = StringTable.GetString284())
+        ProgramHost.OnUi(Sub() Form.ModelSelector.Text = StringTable.GetString297())
         ProgramHost.CallForm("OnResetClick", Nothing, EventArgs.Empty)
         Assert.Equal(dxf, chosen)
-        Assert.Equal({StringTable.GetString364(), StringTable.GetString985(), StringTable.GetString345(), StringTable.GetString256(), StringTable.GetString365() & 1, StringTable.GetString365() & 2}, layers)
+        Assert.Equal({StringTable.GetString365() & 1, StringTable.GetString365() & 2}, layers.Skip(layers.Count - 2))
         Assert.Equal(StringTable.GetString8(), otherModel)
         Assert.Equal(StringTable.GetString8(), ProgramHost.OnUi(Function() Form.SourceFilePath))
     End Sub

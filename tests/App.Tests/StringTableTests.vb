@@ -8,7 +8,7 @@ Public Class StringTableTests
     Public Sub EveryGetterDecodesWholeCharacters()
         Dim getters = GetType(StringTable).GetMethods(BindingFlags.Public Or BindingFlags.Static).
             Where(Function(m) m.Name.StartsWith("GetString") OrElse m.Name.StartsWith("CachedString")).ToList()
-        Assert.Equal(1091, getters.Count)
+        Assert.Equal(1092, getters.Count)
         For Each getter In getters
             ' A slice that cuts a character in two decodes to the replacement character.
             Assert.False(CStr(getter.Invoke(Nothing, Nothing)).Contains(ChrW(&HFFFD)), getter.Name)

@@ -284,6 +284,13 @@ Partial Public Class MainForm
         PositionOverlayControls()
     End Sub
 
+    Private Sub OnGridPainted(ByVal sender As Object, ByVal e As PaintEventArgs)
+        ' A new info row counts as displayed only once the grid has painted it, so an overlay
+        ' hidden for it is placed after the paint. A shown one is left alone: placing it reorders
+        ' the controls, which paints the grid again.
+        If _browseButton IsNot Nothing AndAlso Not _browseButton.Visible Then PositionOverlayControls()
+    End Sub
+
     Private Sub OnRowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs)
         PositionOverlayControls()
     End Sub
@@ -605,7 +612,7 @@ Partial Public Class MainForm
     Private Sub LoadModelRows(ByVal key As String)
         ParameterGrid.Rows.Clear()
         ' One row per key that the model's routine reads from the grid, holding the default the
-        ' routine passes. Every routine draws the part rectangle, which reads GetString280. The
+        ' routine passes, or for a row that ValidateAll bounds, a value inside its bound. Every routine draws the part rectangle, which reads GetString280. The
         ' row and column keys of GetString288 are read for that model by
         ' CamUtilities.ValidateSettings. A key that is not a model gets none of these rows.
         If Not IsKnownKey(key) Then
@@ -621,8 +628,8 @@ Partial Public Class MainForm
             Case StringTable.GetString288()
                 ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
-                ParameterGrid.Rows.Add(StringTable.GetString876(), StringTable.GetString47())
-                ParameterGrid.Rows.Add(StringTable.GetString348(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString876(), StringTable.GetString869())
+                ParameterGrid.Rows.Add(StringTable.GetString348(), StringTable.GetString361())
                 ParameterGrid.Rows.Add(StringTable.GetString351(), StringTable.GetString350())
                 ParameterGrid.Rows.Add(StringTable.GetString349(), StringTable.GetString352())
             Case StringTable.GetString290(), StringTable.GetString292()
@@ -643,14 +650,14 @@ Partial Public Class MainForm
                 ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString881(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString882(), StringTable.GetString47())
-                ParameterGrid.Rows.Add(StringTable.GetString878(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString878(), StringTable.GetString361())
                 ParameterGrid.Rows.Add(StringTable.GetString351(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString349(), StringTable.GetString47())
             Case StringTable.GetString298()
                 ParameterGrid.Rows.Add(StringTable.GetString339(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString341(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString802(), StringTable.GetString47())
-                ParameterGrid.Rows.Add(StringTable.GetString803(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString803(), StringTable.GetString361())
                 ParameterGrid.Rows.Add(StringTable.GetString805(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString806(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
@@ -678,7 +685,7 @@ Partial Public Class MainForm
             Case StringTable.GetString304()
                 ParameterGrid.Rows.Add(StringTable.GetString346(), StringTable.GetString47())
                 ParameterGrid.Rows.Add(StringTable.GetString344(), StringTable.GetString47())
-                ParameterGrid.Rows.Add(StringTable.GetString348(), StringTable.GetString47())
+                ParameterGrid.Rows.Add(StringTable.GetString348(), StringTable.GetString361())
                 ParameterGrid.Rows.Add(StringTable.GetString349(), StringTable.GetString350())
                 ParameterGrid.Rows.Add(StringTable.GetString351(), StringTable.GetString352())
             Case StringTable.GetString306()

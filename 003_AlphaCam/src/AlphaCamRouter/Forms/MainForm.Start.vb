@@ -82,6 +82,7 @@ Partial Public Class MainForm
         AddHandler ParameterGrid.CellFormatting, AddressOf SetCellToolTip
         AddHandler ParameterGrid.Scroll, AddressOf OnGridScrolled
         AddHandler ParameterGrid.SizeChanged, AddressOf OnLayoutChanged
+        AddHandler ParameterGrid.Paint, AddressOf OnGridPainted
         AddHandler ParameterGrid.RowsAdded, AddressOf OnRowsAdded
         AddHandler ParameterGrid.RowsRemoved, AddressOf OnRowsRemoved
         AddHandler ParameterGrid.CellClick, AddressOf OnCellClick

@@ -372,7 +372,7 @@ Partial Friend Class StringTable
             110, 101, 108, 82, 111, 117, 116, 101, 114, 46, 82, 101, 99, 111, 114, 100, 86, 105, 101, 119, 80, 97, 110, 101, 108, 82, 111, 117, 116, 101, 114, 46, 86, 105, 101, 119, 101, 114, 51, 68,
             75, 97, 121, 196, 177, 116, 32, 65, 195, 167, 196, 177, 108, 100, 196, 177, 97, 112, 112, 46, 108, 111, 99, 97, 108, 118, 105, 101, 119, 101, 114, 46, 104, 116, 109, 108, 71, 195, 182, 114,
             195, 188, 110, 116, 195, 188, 108, 101, 121, 105, 99, 105, 32, 98, 97, 197, 159, 108, 97, 116, 196, 177, 108, 97, 109, 97, 100, 196, 177, 58, 32, 80, 97, 110, 101, 108, 82, 111, 117, 116,
-            101, 114, 46, 72, 101, 108, 112, 47, 72, 97, 110, 100, 108, 101
+            101, 114, 46, 72, 101, 108, 112, 47, 72, 97, 110, 100, 108, 101, 52
         }
     End Sub
     Public Shared Function CachedString376() As String
@@ -1175,6 +1175,9 @@ Partial Friend Class StringTable
     End Function
     Public Shared Function GetString868() As String
         Return If(Cache(868), DecodeAndCache(868, 8085, 3))
+    End Function
+    Public Shared Function GetString869() As String
+        Return If(Cache(869), DecodeAndCache(869, 14774, 1))
     End Function
     Public Shared Function GetString870() As String
         Return If(Cache(870), DecodeAndCache(870, 8088, 9))
