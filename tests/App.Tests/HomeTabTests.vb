@@ -83,6 +83,26 @@ Public Class HomeTabTests
     End Sub
 
     <Fact>
+    Public Sub RowAndColumnCountsAreRefusedUnlessGivenTogetherForEachModelThatHasThem()
+        Dim setRow = Sub(key As String, value As String) form.ParameterGrid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) key.Equals(r.Cells(0).Value)).Cells(1).Value = value
+        ' Desen Oyma, Oval Kapak and Kafes Oyma, picked from the list.
+        For Each model In {StringTable.GetString289(), StringTable.GetString297(), StringTable.GetString305()}
+            ProgramHost.OnUi(Sub()
+                                 NewPart("600", "800", "1", model)
+                                 setRow(StringTable.GetString349(), "3")
+                                 form.AddButton.PerformClick()
+                             End Sub)
+            Assert.Equal(Messages.Text61, ProgramHost.Messages.Single())
+            ProgramHost.OnUi(Sub()
+                                 setRow(StringTable.GetString351(), "2")
+                                 form.AddButton.PerformClick()
+                             End Sub)
+            Assert.Empty(ProgramHost.Messages)
+            Assert.Equal(model, Queue().Single()(StringTable.GetString94()))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub DeleteAndClearTakeJobsOffTheQueueOnlyWhenConfirmed()
         ProgramHost.OnUi(Sub()
                              NewPart("300", "500", "1", StringTable.GetString284())

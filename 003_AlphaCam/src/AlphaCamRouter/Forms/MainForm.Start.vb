@@ -64,7 +64,6 @@ Partial Public Class MainForm
         AddHandler DeleteCustomerItem.Click, AddressOf DeleteSelectedCustomer
         AddHandler ClearCustomerItem.Click, AddressOf ShowSettingsTab
         AddHandler GetMainTabs.SelectedIndexChanged, AddressOf OnTabSelectedChanged
-        AddHandler BackupFrequencyComboBox.SelectedIndexChanged, AddressOf EnsureFolderOnLoad
         AddHandler CsvSettingsButton.Click, AddressOf LoadSettingsIntoForm
         AddHandler CsvBrowseButton.Click, AddressOf BrowseFolder
         AddHandler CsvSaveButton.Click, AddressOf SaveSettingsFromForm
@@ -123,7 +122,9 @@ Partial Public Class MainForm
         BuildSecondaryGrid()
         LoadFileLists()
         ' The stored settings go in once the tool lists are filled, before anything reads them.
+        ' A stored backup frequency asks for no folder here: Shown asks once.
         JobStore.ApplySettings(Me)
+        AddHandler BackupFrequencyComboBox.SelectedIndexChanged, AddressOf EnsureFolderOnLoad
         UpdateOptionControls(Me, EventArgs.Empty)
         CreateButtons()
         ToggleButtonColumn(False)
