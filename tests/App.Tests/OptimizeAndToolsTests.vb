@@ -231,13 +231,22 @@ Public Class OptimizeAndToolsTests
         Dim stray = IO.Path.Combine(JobStore.BackupName, "stray.txt")
         IO.File.WriteAllText(stray, "")
 
-        Dim dialog = OpenModal(ClickOnSettingsTab(Form.GetRestoreButton), Function(f) DialogOf(Of OpenFileDialog)(f) IsNot Nothing)
         ' The file is typed into the dialog's name box and opened, as a user does.
-        CloseModal(Sub()
-                       Dim part = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(DialogOf(Of OpenFileDialog)(dialog))
-                       CType(part("fileNameComboBox"), ComboBox).Text = zip
-                       CType(part("openSaveButton"), Button).PerformClick()
-                   End Sub)
+        Dim restore = Sub(chosen As String)
+                          Dim dialog = OpenModal(ClickOnSettingsTab(Form.GetRestoreButton), Function(f) DialogOf(Of OpenFileDialog)(f) IsNot Nothing)
+                          CloseModal(Sub()
+                                         Dim part = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(DialogOf(Of OpenFileDialog)(dialog))
+                                         CType(part("fileNameComboBox"), ComboBox).Text = chosen
+                                         CType(part("openSaveButton"), Button).PerformClick()
+                                     End Sub)
+                      End Sub
+        ' A backup that can't be read leaves the folder as it was.
+        Dim broken = IO.Path.Combine(ProgramHost.NewFolder(), StringTable.CachedString413() & StringTable.CachedString414())
+        MakeBackup(broken, DateTime.Now)
+        restore(broken)
+        Assert.DoesNotContain(Messages.Text24, ProgramHost.Messages)
+        Assert.True(IO.File.Exists(stray))
+        restore(zip)
 
         Assert.Contains(Messages.Text24, ProgramHost.Messages)
         Assert.True(IO.File.Exists(record))

@@ -31,7 +31,7 @@ Module BackupManager
             Return
         End If
 
-        ' Every failure, such as a locked file or a full disk, ends the run silently.
+        ' Every failure, such as a locked file or a full disk, ends the run and is shown to the user.
         Try
             Dim zamanDamgasi As String = DateTime.Now.ToString(StringTable.CachedString412())
             Dim zipDosyaYolu As String = IO.Path.Combine(dosyaKlasoru, StringTable.CachedString413() & zamanDamgasi & StringTable.CachedString414())
@@ -64,8 +64,8 @@ Module BackupManager
                 Next
             End If
 
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Messages.Text01, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -101,14 +101,23 @@ Module BackupManager
 
             If dlg.ShowDialog() = DialogResult.OK Then
                 Try
+                    ' The archive is extracted to a sibling folder first. The target is only
+                    ' replaced after extraction succeeds.
+                    Dim geciciKlasor As String = IO.Path.GetFullPath(targetFolder).TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar) & "." & IO.Path.GetRandomFileName()
+                    Try
+                        IO.Compression.ZipFile.ExtractToDirectory(dlg.FileName, geciciKlasor)
+                    Catch
+                        Try
+                            If IO.Directory.Exists(geciciKlasor) Then IO.Directory.Delete(geciciKlasor, True)
+                        Catch
+                        End Try
+                        Throw
+                    End Try
+
                     If IO.Directory.Exists(targetFolder) Then
-                        ' The target is deleted before extraction. If extraction then fails, its
-                        ' old contents are already gone.
                         IO.Directory.Delete(targetFolder, True)
                     End If
-                    IO.Directory.CreateDirectory(targetFolder)
-
-                    IO.Compression.ZipFile.ExtractToDirectory(dlg.FileName, targetFolder)
+                    IO.Directory.Move(geciciKlasor, targetFolder)
 
                     MessageBox.Show(Messages.Text24, Messages.Text07, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Catch ex As Exception
