@@ -4,10 +4,11 @@ Imports App.Strings
 Namespace AlphaCam.Nesting
     Module CamJobBuilder
         ''' <summary>
-        ''' These fields are read once, when the module is first used, not on every run.
+        ''' These fields are read once, when the module is first used; only the active drawing is
+        ''' read again when RunJob creates a new drawing.
         ''' </summary>
         Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
-        Private ReadOnly activeDrawing As AlphaCAMRouter.Drawing = camApp.ActiveDrawing
+        Private activeDrawing As AlphaCAMRouter.Drawing = camApp.ActiveDrawing
         Private ReadOnly mainWindow As MainForm = My.Forms.MainForm
 
         Private Function ToSingle(value As Double) As Single
@@ -22,6 +23,7 @@ Namespace AlphaCam.Nesting
 
         Public Sub RunJob()
             camApp.[New]()
+            activeDrawing = camApp.ActiveDrawing
             DrawingUpdateController.SuspendScreenUpdates(camApp)
             ' Both path sets are built lazily, at most once per run, and are shared by every tool
             ' row on their layer.
