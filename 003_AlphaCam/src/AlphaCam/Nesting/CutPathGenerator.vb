@@ -6,10 +6,15 @@ Friend Module CutPathGenerator
 
     Private Const Pi As Double = 3.14159265358979
     ''' <summary>
-    ''' These fields are read once, when the module is first used.
+    ''' These fields are read once, when the module is first used. The drawing is read from the
+    ''' application each time it is needed.
     ''' </summary>
     Private ReadOnly _app As AlphaCAMRouter.App = AppState.RouterApp
-    Private ReadOnly _drawing As AlphaCAMRouter.Drawing = _app.ActiveDrawing
+    Private ReadOnly Property _drawing As AlphaCAMRouter.Drawing
+        Get
+            Return _app.ActiveDrawing
+        End Get
+    End Property
     Private ReadOnly _form As MainForm = My.Forms.MainForm
     ''' <summary>
     ''' ComputeHatchSpacing writes _hatchSpacing, and its caller reads it immediately after, so the
