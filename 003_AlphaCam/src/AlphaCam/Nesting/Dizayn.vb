@@ -5,10 +5,10 @@ Namespace AlphaCam.Nesting
 Module ToolpathBuilder2
     Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
     ''' <summary>
-    ''' This is captured once on first use of the module and never reassigned, including after
-    ''' camApp.New.
+    ''' This is captured on first use of the module and reassigned after camApp.New in
+    ''' GenerateAllToolpaths.
     ''' </summary>
-    Private ReadOnly camDrawing As AlphaCAMRouter.Drawing = camApp.ActiveDrawing
+    Private camDrawing As AlphaCAMRouter.Drawing = camApp.ActiveDrawing
     Private ReadOnly ownerForm As MainForm = My.Forms.MainForm
 
     Private Function ToSingle(value As Double) As Single
@@ -20,6 +20,7 @@ Module ToolpathBuilder2
     ''' </summary>
     Public Sub GenerateAllToolpaths()
         camApp.[New]()
+        camDrawing = camApp.ActiveDrawing
         DrawingUpdateController.SuspendScreenUpdates(camApp)
 
         Dim slottedPaths As AlphaCAMRouter.Paths = Nothing
