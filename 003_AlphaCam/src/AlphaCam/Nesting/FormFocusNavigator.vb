@@ -97,6 +97,7 @@ Namespace AlphaCam.Nesting
                 Throw New ArgumentException(App.Strings.StringTable.GetString798())
             End If
             _groups(groupName) = controls.Where(Function(ctl As Control) ctl IsNot Nothing).ToList()
+            RegisterEnterHandlers(groupName, _groups(groupName))
         End Sub
 
         Public Sub DefineGroupFromContainer(groupName As String, container As Control)
@@ -133,7 +134,15 @@ Namespace AlphaCam.Nesting
             If Not _groups.ContainsKey(groupName) Then
                 Throw New ArgumentException(App.Strings.StringTable.GetString800() & groupName)
             End If
-            _groups(groupName) = controls.Where(Function(ctl As Control) ctl IsNot Nothing).ToList()
+            Dim newList As List(Of Control) = controls.Where(Function(ctl As Control) ctl IsNot Nothing).ToList()
+            For Each oldCtl As Control In _groups(groupName)
+                Dim mapped As String = Nothing
+                If Not newList.Contains(oldCtl) AndAlso _controlGroups.TryGetValue(oldCtl, mapped) AndAlso String.Equals(mapped, groupName, StringComparison.OrdinalIgnoreCase) Then
+                    _controlGroups.Remove(oldCtl)
+                End If
+            Next
+            _groups(groupName) = newList
+            RegisterEnterHandlers(groupName, newList)
         End Sub
 
         Public Sub StartNavigation(groupName As String)
