@@ -12,11 +12,15 @@ Namespace AlphaCam.Nesting
 Module PanelRouter
 
 	''' <summary>
-	''' These three fields are read once, when the module is first used, and are not read again
-	''' after camApp.[New]() runs later.
+	''' The app and form fields are read once, when the module is first used. The drawing is
+	''' read from the app on each use, so it follows camApp.[New]().
 	''' </summary>
 	Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
-	Private ReadOnly camDrawing As Drawing = camApp.ActiveDrawing
+	Private ReadOnly Property camDrawing As Drawing
+		Get
+			Return camApp.ActiveDrawing
+		End Get
+	End Property
 	Private ReadOnly partForm As MainForm = My.Forms.MainForm
 	Private Function ToSingle(ByVal value As Double) As Single
 		Return CSng(value)
@@ -136,6 +140,7 @@ Module PanelRouter
 					sourcePath.Delete()
 				Next
 
+				If (maxX < minX) Then Continue For
 				Dim boundary As Path = camDrawing.CreateRectangle(minX - margin, minY - margin, maxX + margin, maxY + margin)
 				boundary.Color = CType(12, AcamColor)
 				boundary.ToolInOut = CType(1, AcamToolInOut)
@@ -259,8 +264,8 @@ Module PanelRouter
 		End If
 
 		Dim gap As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString878(), StringTable.GetString47()))
-		Dim rowCount As Integer = CInt(CamUtilities.LookupGridValue(StringTable.GetString351(), StringTable.GetString47()))
-		Dim columnCount As Integer = CInt(CamUtilities.LookupGridValue(StringTable.GetString349(), StringTable.GetString47()))
+		Dim rowCount As Integer = CInt(NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString351(), StringTable.GetString47())))
+		Dim columnCount As Integer = CInt(NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString349(), StringTable.GetString47())))
 		' Example: inner width 550, frame 40, gap 10 and 3 columns give (550 - 80 - 20) / 3 = 150.
 		' With zero rows or columns the loops do not run and the collection is returned empty.
 		Dim cellWidth = ((innerRight - innerLeft - 2 * frameWidth - gap * (columnCount - 1)) / columnCount)
@@ -315,11 +320,18 @@ Module PanelRouter
 		Next
 
 		' Helper geometry is removed so only the pockets stay in the drawing. A failing Delete
-		' skips the Deletes that follow it.
+		' does not stop the Deletes that follow it.
 		Try
 			outline.Delete()
-			boundary.Delete()
-
+		Catch
+		End Try
+		Try
+			If (boundary IsNot Nothing) Then
+				boundary.Delete()
+			End If
+		Catch
+		End Try
+		Try
 			If (handleCut IsNot Nothing) Then
 				handleCut.Delete()
 			End If
