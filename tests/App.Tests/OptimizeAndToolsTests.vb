@@ -153,6 +153,19 @@ Public Class OptimizeAndToolsTests
             CloseModal(Sub() editor._btnKapat.PerformClick())
             Dim names = ProgramHost.OnUi(Function() panel.Controls.OfType(Of DataGridView)().Single().Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)).ToList())
             Assert.Equal({"B"}, names)
+
+            ' A plates file that can't be read is not overwritten by a save.
+            Dim stored = IO.Path.Combine(AppState.DataFolder, StringTable.GetString184())
+            IO.File.WriteAllText(stored, "[")
+            ' Opened once the load's error has been answered; Save is then off.
+            Dim answered = Function(f As Form) TypeOf f Is PlateLayoutForm AndAlso Not CType(f, PlateLayoutForm)._btnKaydet.Enabled AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(box) box.GetType().Name = "MessageBoxForm")
+            editor = CType(OpenModal(Sub() panel.Controls.OfType(Of Button)().Single().PerformClick(), answered), PlateLayoutForm)
+            ProgramHost.OnUi(Sub()
+                                 editor._txtAd.Text = "C"
+                                 editor._btnKaydet.PerformClick()
+                             End Sub)
+            CloseModal(Sub() editor._btnKapat.PerformClick())
+            Assert.Equal("[", IO.File.ReadAllText(stored))
         Finally
             RemovePlates()
         End Try

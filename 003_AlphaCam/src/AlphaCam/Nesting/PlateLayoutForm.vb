@@ -48,6 +48,7 @@ Public Class PlateLayoutForm
         Try
 
             plates = BoardRepository.LoadBoards()
+            _btnKaydet.Enabled = True
 
             ' Clearing DataSource first forces the ListBox to rebind. Binding selects the first
             ' item, which fills the fields through SelectedIndexChanged.
@@ -65,6 +66,7 @@ Public Class PlateLayoutForm
                 Next
             End If
         Catch ex As Exception
+            _btnKaydet.Enabled = False
             MessageBox.Show(ex.Message, StringTable.GetString239(), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
