@@ -6,7 +6,11 @@ Namespace AlphaCam.Nesting
 Module PocketCutter
 
     Private ReadOnly cadApp As AlphaCAMRouter.App = AppState.RouterApp
-    Private ReadOnly activeDrawing As AlphaCAMRouter.Drawing = cadApp.ActiveDrawing
+    Private ReadOnly Property activeDrawing As AlphaCAMRouter.Drawing
+        Get
+            Return cadApp.ActiveDrawing
+        End Get
+    End Property
     Private ReadOnly ownerForm As MainForm = My.Forms.MainForm
 
     Private Function ToSingle(value As Double) As Single
