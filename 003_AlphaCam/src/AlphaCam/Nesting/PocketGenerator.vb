@@ -5,7 +5,11 @@ Imports App.Strings
 Namespace AlphaCam.Nesting
 Friend Module PocketGenerator
     Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
-    Private ReadOnly activeDrawing As Drawing = camApp.ActiveDrawing
+    Private ReadOnly Property activeDrawing As Drawing
+        Get
+            Return camApp.ActiveDrawing
+        End Get
+    End Property
     Private ReadOnly mainWindow As MainForm = My.Forms.MainForm
 
 
