@@ -6,7 +6,11 @@ Namespace AlphaCam.Nesting
 Module PocketingModule
 
     Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
-    Private ReadOnly activeDrawing As AlphaCAMRouter.Drawing = camApp.ActiveDrawing
+    Private ReadOnly Property activeDrawing As AlphaCAMRouter.Drawing
+        Get
+            Return camApp.ActiveDrawing
+        End Get
+    End Property
     Private ReadOnly ownerForm As MainForm = My.Forms.MainForm
 
     Private Function ToSingle(value As Double) As Single
