@@ -8,7 +8,6 @@ Imports App.Strings
 Namespace AlphaCam.Nesting
     Module ProjectExporter
         Private routerApp As AlphaCAMRouter.App = AppState.RouterApp
-        Private ReadOnly mainForm As MainForm = Application.OpenForms.OfType(Of MainForm)().FirstOrDefault()
 
         Sub ExportProject()
             Dim currentForm = Application.OpenForms.OfType(Of MainForm)().FirstOrDefault()
@@ -236,8 +235,9 @@ Namespace AlphaCam.Nesting
         Private Sub SaveBottomCleaning()
             ' Errors are shown to the user and not rethrown, so the export still finishes.
             Try
-                Dim sourceFolder As String = mainForm.BottomCleaning.Text
-                Dim priority As Double = NumericText.ParseNumber(mainForm.BottomCleaningSpeed.Text)
+                Dim openForm As MainForm = Application.OpenForms.OfType(Of MainForm)().FirstOrDefault()
+                Dim sourceFolder As String = openForm.BottomCleaning.Text
+                Dim priority As Double = NumericText.ParseNumber(openForm.BottomCleaningSpeed.Text)
                 NestingService.SaveMillStyle(sourceFolder, priority, StringTable.GetString796())
             Catch ex As Exception
                 MessageBox.Show(Messages.Format(Messages.Text31, ex.Message), Messages.Text01)
