@@ -616,7 +616,8 @@ Module ToolpathBuilder
         Dim result As AlphaCAMRouter.Paths = Nothing
         Try
             result = millData.Pocket()
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             ' The path is deselected even when Pocket throws, so it does not stay selected for the
             ' next selection-based call.
@@ -654,7 +655,8 @@ Module ToolpathBuilder
         Dim result As AlphaCAMRouter.Paths = Nothing
         Try
             result = millData.RoughFinish()
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             path.Selected = False
         End Try
@@ -941,10 +943,18 @@ Module ToolpathBuilder
         Dim leftArea As Double = BoxArea(leftPath)
 
         If distance > 0.0 Then
-            If rightArea >= leftArea Then Return rightPath
+            If rightArea >= leftArea Then
+                CamUtilities.DeletePath(leftPath)
+                Return rightPath
+            End If
+            CamUtilities.DeletePath(rightPath)
             Return leftPath
         Else
-            If rightArea <= leftArea Then Return rightPath
+            If rightArea <= leftArea Then
+                CamUtilities.DeletePath(leftPath)
+                Return rightPath
+            End If
+            CamUtilities.DeletePath(rightPath)
             Return leftPath
         End If
     End Function
@@ -1248,13 +1258,13 @@ Module ToolpathBuilder
         If handlePath Is Nothing Then Return Nothing
 
         Dim closedPath As AlphaCAMRouter.Path = If(keepOpen, handlePath, CloseOpenPath(drawing, handlePath))
-        closedPath = EnsureClosed(drawing, closedPath)
+        If Not keepOpen Then closedPath = EnsureClosed(drawing, closedPath)
 
         If closedPath Is Nothing Then Return Nothing
 
         Dim result As AlphaCAMRouter.Path = closedPath
 
-        ' Offsets smaller than 0.0001 leave the closed handle as the result. The closed path is
+        ' Offsets smaller than 0.0001 leave the handle path as the result. The closed path is
         ' deleted only when deleteOriginal is set and the offset produced a different path, so the
         ' returned path is never the deleted one.
         If Math.Abs(offset) > 0.0001 Then
