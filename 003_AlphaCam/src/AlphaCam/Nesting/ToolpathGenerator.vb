@@ -5,7 +5,7 @@ Imports App.Strings
 Namespace AlphaCam.Nesting
 Module ToolpathGenerator
     Private ReadOnly appi As AlphaCAMRouter.App = AppState.RouterApp
-    Private ReadOnly drawing As AlphaCAMRouter.Drawing = appi.ActiveDrawing
+    Private drawing As AlphaCAMRouter.Drawing = appi.ActiveDrawing
     Private ReadOnly form As MainForm = My.Forms.MainForm
     Private Function ToSingle(ByVal f As Double) As Single
         Return CSng(f)
@@ -54,6 +54,7 @@ Module ToolpathGenerator
         Dim klist6 As AlphaCAMRouter.Paths = Nothing
 
         appi.[New]()
+        drawing = appi.ActiveDrawing
         DrawingUpdateController.SuspendScreenUpdates(appi)
 
         Dim skipRows As Boolean = False
@@ -261,7 +262,7 @@ Module ToolpathGenerator
         drawing.SetLayer(Nothing)
         ' With skipSave the outline is drawn, but neither the save nor the following command runs.
         If skipSave Then Return
-        drawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, fileName + StringTable.GetString332()))
+        drawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) + StringTable.GetString332()))
         appi.Run(StringTable.GetString333())
     End Sub
 #End Region
@@ -378,6 +379,9 @@ Module ToolpathGenerator
                     ' The shape is offset by the margin plus 0.01 before hatching, so a margin of
                     ' 5 gives 5.01.
                     shape = TryCast(appi.Run(StringTable.GetString329(), shape, hatchMargin + 0.01, False, False, StringTable.GetString342()), AlphaCAMRouter.Path)
+                    If shape Is Nothing Then
+                        Return resultPaths
+                    End If
                     Dim hatchPaths As AlphaCAMRouter.Paths = document.HatchPath(shape, AlphaCAMRouter.AcamHatchStyle.acamHatchLINES, 90.0, hatchSpacing, 20.0)
                     ' The offset shape is deleted once hatched, so callers receive only the hatch
                     ' lines.
