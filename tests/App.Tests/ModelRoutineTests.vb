@@ -18,12 +18,13 @@ Public Class ModelRoutineTests
     ''' hinges on the left edge and the first team row as the bottom pocket row on the 12 mm tool.
     ''' With handle, a handle 200 long and 80 deep is centred on the top edge, cut with the 8 mm tool.
     ''' </summary>
-    Friend Shared Function RunModel(model As String, rows As String()(), Optional params As String() = Nothing, Optional handle As Boolean = False, Optional source As String = Nothing) As (Main As Cam.Drawing, Bottom As Cam.Drawing)
+    Friend Shared Function RunModel(model As String, rows As String()(), Optional params As String() = Nothing, Optional handle As Boolean = False, Optional source As String = Nothing, Optional waves As Boolean = False) As (Main As Cam.Drawing, Bottom As Cam.Drawing)
         Dim form = ProgramHost.Form
         ProgramHost.OnUi(Sub()
                              ' A model chosen anew rebuilds its rows, as the wave box's last state does not carry over.
                              form.ModelSelector.SelectedIndex = -1 : form.GetWaveCheck.Checked = False
                              form.ModelSelector.Text = model
+                             form.GetWaveCheck.Checked = waves
                              form.GetMainTabs.SelectedTab = form.GetHomeTab
                              form.SourceFilePath = If(source, StringTable.GetString8())
                              form.PartWidthTextBox.Text = "600" : form.PartLength.Text = "800" : form.PlateThickness.Text = "18"
@@ -147,6 +148,10 @@ Public Class ModelRoutineTests
         Assert.All(hatch, Sub(b) Assert.True(Math.Abs((b(2) - b(0)) - (b(3) - b(1))) < 0.2 AndAlso b(0) >= 47 AndAlso b(2) <= 553 AndAlso b(1) >= 47 AndAlso b(3) <= 753))
         Assert.Equal({56.0, 56.0, 544.0, 744.0}, Box(Assert.Single(CutBy(job.Main, 12))))
         AssertSizingCut(job.Main)
+        ' With waves the row's lines are cut 5 deep from the top, as every other row is.
+        Dim waves = RunModel(StringTable.GetString286(), {({StringTable.GetString1018(), "Freze_6", Contour})}, {StringTable.GetString964(), "40"}, waves:=True)
+        Assert.NotEmpty(CutBy(waves.Main, 6))
+        Assert.All(CutBy(waves.Main, 6), Sub(p) Assert.Equal(13.0F, p.GetMillData().FinalDepth))
     End Sub
 
     <Fact>

@@ -370,10 +370,10 @@ Module ToolpathOperations
         End If
 
         Try
-            ' StartDepth is passed as an absolute final level here, not subtracted from the top
-            ' level as in RunOperation.
-            Dim millData As AlphaCAMRouter.MillData = CreateMillData(settings, CSng(settings.StartDepth))
-            millData.PolylineToolSide = CType(settings.ToolNumber, AcamToolSide)
+            ' StartDepth is subtracted from the top level here, as in RunOperation, and only the
+            ' sign of ToolNumber gives the tool side, as in SetToolSide.
+            Dim millData As AlphaCAMRouter.MillData = CreateMillData(settings, GetFinalDepth(settings.StartDepth))
+            millData.PolylineToolSide = CType(Math.Sign(settings.ToolNumber), AcamToolSide)
             millData.ChordError = 0.05F
             millData.CutPolylines()
         Catch ex As Exception
@@ -430,7 +430,7 @@ Module ToolpathOperations
             ' The holes are spaced evenly between the two gaps. For example, width 600, gaps 100
             ' and 100, and count 3 give a step of 200 and positions 100, 300 and 500.
             Dim stepSize As Double = (NumericText.ParseNumber(ownerForm.PartWidthTextBox.Text) - NumericText.ParseNumber(ownerForm.HingeTopGap.Text) - NumericText.ParseNumber(ownerForm.HingeBottomGap.Text)) / (NumericText.ParseNumber(ownerForm.HingeCount.Text) - 1.0)
-            For position As Double = NumericText.ParseNumber(ownerForm.HingeBottomGap.Text) To NumericText.ParseNumber(ownerForm.PartWidthTextBox.Text) - NumericText.ParseNumber(ownerForm.HingeTopGap.Text) Step stepSize
+            For position As Double = NumericText.ParseNumber(ownerForm.HingeBottomGap.Text) To NumericText.ParseNumber(ownerForm.PartWidthTextBox.Text) - NumericText.ParseNumber(ownerForm.HingeTopGap.Text) + 0.001 Step stepSize
                 ' Holes sit 22.5 in from one edge or the other, depending on the selector.
                 Dim offset As Double = If(ownerForm.HingeSelector.Text = StringTable.GetString58(), NumericText.ParseNumber(ownerForm.PartLength.Text) - 22.5, 22.5)
                 ' Circles are left selected so DrillBottomHinge drills them.
@@ -443,7 +443,7 @@ Module ToolpathOperations
         ElseIf ownerForm.HingeSelector.Text = StringTable.GetString53() OrElse ownerForm.HingeSelector.Text = StringTable.GetString55() Then
             ' Same spacing as above, but along the part length.
             Dim stepSize As Double = (NumericText.ParseNumber(ownerForm.PartLength.Text) - NumericText.ParseNumber(ownerForm.HingeBottomGap.Text) - NumericText.ParseNumber(ownerForm.HingeTopGap.Text)) / (NumericText.ParseNumber(ownerForm.HingeCount.Text) - 1.0)
-            For position As Double = NumericText.ParseNumber(ownerForm.HingeBottomGap.Text) To NumericText.ParseNumber(ownerForm.PartLength.Text) - NumericText.ParseNumber(ownerForm.HingeTopGap.Text) Step stepSize
+            For position As Double = NumericText.ParseNumber(ownerForm.HingeBottomGap.Text) To NumericText.ParseNumber(ownerForm.PartLength.Text) - NumericText.ParseNumber(ownerForm.HingeTopGap.Text) + 0.001 Step stepSize
                 Dim offset As Double = If(ownerForm.HingeSelector.Text = StringTable.GetString53(), 22.5, NumericText.ParseNumber(ownerForm.PartWidthTextBox.Text) - 22.5)
                 drawing.CreateCircle(35.0, offset, position).Selected = True
             Next
