@@ -58,7 +58,9 @@ Public Class StartupJobsTests
             ProgramHost.Answers.Enqueue(DialogResult.Yes)
             ProgramHost.OnUi(Sub() UpdateManager.CheckForUpdates())
         End Using
-        Assert.Equal({String.Format(StringTable.GetString1010(), newer)}, ProgramHost.Messages)
+        ' The setup is not found: its failed download is reported after the offer.
+        Assert.Equal(2, ProgramHost.Messages.Count)
+        Assert.Equal(String.Format(StringTable.GetString1010(), newer), ProgramHost.Messages(0))
         Assert.Equal({New Uri(StringTable.GetString1009()).AbsolutePath, New Uri(StringTable.GetString1008()).AbsolutePath}, asked)
     End Sub
 

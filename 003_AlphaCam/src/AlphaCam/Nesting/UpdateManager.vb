@@ -52,6 +52,7 @@ Friend Module UpdateManager
             Application.Exit()
             Environment.Exit(0)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Messages.Text12, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
