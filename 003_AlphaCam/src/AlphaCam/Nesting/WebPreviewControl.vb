@@ -15,6 +15,9 @@ Namespace AlphaCam.Nesting
 
         Public Sub New()
             InitializeComponent()
+            AddHandler Disposed, Sub(s As Object, e As EventArgs)
+                                     If server IsNot Nothing Then server.Close()
+                                 End Sub
             ' At design time no WebView2 is created and webView stays Nothing, so
             ' StartInitialization must only be called at run time.
             If LicenseManager.UsageMode <> LicenseUsageMode.Designtime Then
@@ -59,8 +62,9 @@ Namespace AlphaCam.Nesting
             Dim webRoot As String = Path.GetFullPath(webFolder).TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar) & Path.DirectorySeparatorChar
 
             While server.IsListening
+                Dim context As HttpListenerContext = Nothing
                 Try
-                    Dim context As HttpListenerContext = server.GetContext()
+                    context = server.GetContext()
                     Dim requestPath As String = context.Request.Url.AbsolutePath.TrimStart("/"c)
 
                     If requestPath = StringTable.GetString8() Then
@@ -102,6 +106,7 @@ Namespace AlphaCam.Nesting
                     ' current request, and the loop keeps serving while the listener is open.
                     context.Response.OutputStream.Close()
                 Catch ex As Exception
+                    If context IsNot Nothing Then context.Response.Abort()
                 End Try
             End While
         End Sub
