@@ -67,6 +67,7 @@ Partial Public Class MainForm
                 ' _isDirty stays True for the whole run, which stops EnsureFolderOnLoad from
                 ' opening the backup folder dialog mid-batch.
                 _isDirty = True
+                Try
                 _alphaCamApp.DisableUndo = True
                 _alphaCamApp.Visible = False
                 AppState.SelectedIds.Clear()
@@ -155,6 +156,11 @@ Partial Public Class MainForm
                 LogQueue.WriteLogEntry(StringTable.GetString242, StringTable.GetString1051 & jobs.Count, False)
 
                 _isDirty = False
+                Finally
+                    _alphaCamApp.DisableUndo = False
+                    _alphaCamApp.Visible = True
+                    _isDirty = False
+                End Try
             End Using
         End If
     End Sub
@@ -183,6 +189,7 @@ Partial Public Class MainForm
                 ' Same sequence as RunProcessingQueue; changes made to one are expected in the
                 ' other.
                 _isDirty = True
+                Try
                 _alphaCamApp.DisableUndo = True
                 _alphaCamApp.Visible = False
                 AppState.SelectedIds.Clear()
@@ -255,6 +262,11 @@ Partial Public Class MainForm
                 LogQueue.WriteLogEntry(StringTable.GetString242, StringTable.GetString1051 & jobs.Count, False)
 
                 _isDirty = False
+                Finally
+                    _alphaCamApp.DisableUndo = False
+                    _alphaCamApp.Visible = True
+                    _isDirty = False
+                End Try
             End Using
         End If
     End Sub
@@ -335,7 +347,7 @@ Partial Public Class MainForm
         Dim job As Dictionary(Of String, String) = jobs.Item(index)
 
         Dim jobName As String = If(job.ContainsKey(StringTable.GetString93), job(StringTable.GetString93), StringTable.GetString1052)
-        LogQueue.WriteLogEntry(StringTable.GetString1053, String.Format(StringTable.GetString1054, jobName, index + 1), False)
+        LogQueue.WriteLogEntry(StringTable.GetString1053, String.Format(StringTable.GetString1054, jobName, index + 1), True)
         LogQueue.WriteLogEntry(StringTable.GetString1053, String.Format(StringTable.GetString1054, jobName, index + 1), False)
 
         JobStore.ApplyJobToForm(Me, job)
