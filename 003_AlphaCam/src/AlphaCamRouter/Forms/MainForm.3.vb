@@ -342,7 +342,7 @@ Partial Public Class MainForm
         ParameterGrid.Columns(0).ReadOnly = True
         ' A negative row index is the header row, which has no parameter name, so it gets no
         ' tooltip.
-        If e.RowIndex >= 0 Then
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
             Dim dgv As DataGridView = CType(sender, DataGridView)
             Dim cariHucre As DataGridViewCell = dgv.Rows(e.RowIndex).Cells(e.ColumnIndex)
             Dim parametreAdi As String = dgv.Rows(e.RowIndex).Cells(0).Value?.ToString()
