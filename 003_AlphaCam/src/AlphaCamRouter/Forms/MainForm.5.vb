@@ -210,7 +210,7 @@ Partial Public Class MainForm
                     If prevRfidChecked Then
                         For col As Integer = 0 To TeamSettingsGrid.Columns.Count - 1
                             ' Checkbox sütununu hariç tut
-                            If TeamSettingsGrid.Columns(col).Name <> StringTable.GetString324() Then
+                            If TeamSettingsGrid.Columns(col).Name <> StringTable.GetString324() AndAlso TeamSettingsGrid.Columns(col).Name <> StringTable.GetString325() Then
                                 targetRow.Cells(col).Value = prevRow.Cells(col).Value
                             End If
                         Next
@@ -545,8 +545,9 @@ Partial Public Class MainForm
 
     End Sub
     Private Sub OpenOptionsDialog(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim grKullan As LogForm = New LogForm()
-        grKullan.ShowDialog()
+        Using grKullan As LogForm = New LogForm()
+            grKullan.ShowDialog()
+        End Using
 
     End Sub
 
