@@ -124,7 +124,7 @@ Namespace AlphaCamRouter.Forms
 
                         Case StringTable.GetString345()
 
-                            Dim rowDepth As Double = Val(row.Cells(StringTable.GetString328()).Value)
+                            Dim rowDepth As Double = NumericText.ParseObject(row.Cells(StringTable.GetString328()).Value)
                             ' The feed is narrowed to single precision here.
                             Dim feed As Double = CSng(NumericText.ParseNumber(mainWindow.BottomMillingSpeed.Text))
                             Dim offsetValue As Double = NumericText.ParseObject(row.Cells(StringTable.GetString327()).Value)
