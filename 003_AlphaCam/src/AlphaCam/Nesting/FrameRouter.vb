@@ -12,7 +12,11 @@ Namespace AlphaCam.Nesting
 Module FrameRouter
 
 	Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
-	Private ReadOnly camDrawing As Drawing = camApp.ActiveDrawing
+	Private ReadOnly Property camDrawing As Drawing
+		Get
+			Return camApp.ActiveDrawing
+		End Get
+	End Property
 	Private ReadOnly partForm As MainForm = My.Forms.MainForm
 
 	Private Function ToSingle(ByVal value As Double) As Single

@@ -5,11 +5,16 @@ Imports App.Strings
 Namespace AlphaCam.Nesting
     Friend Module PathRunner
         ''' <summary>
-        ''' These three fields are read once, when the module is first used. Later changes to
-        ''' AppState.RouterApp, the active drawing or the form instance are not seen here.
+        ''' routerApp and form are read once, when the module is first used, while activeDrawing
+        ''' is read from routerApp on each use. Later changes to AppState.RouterApp or the form
+        ''' instance are not seen here.
         ''' </summary>
         Private ReadOnly routerApp As AlphaCAMRouter.App = AppState.RouterApp
-        Private ReadOnly activeDrawing As AlphaCAMRouter.Drawing = CType(routerApp, IAlphaCamApp).ActiveDrawing
+        Private ReadOnly Property activeDrawing As AlphaCAMRouter.Drawing
+            Get
+                Return CType(routerApp, IAlphaCamApp).ActiveDrawing
+            End Get
+        End Property
         Private ReadOnly form As MainForm = My.Forms.MainForm
 
         Private Function ToSingle(value As Double) As Single

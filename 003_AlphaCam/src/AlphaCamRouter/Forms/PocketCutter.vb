@@ -8,10 +8,13 @@ Namespace AlphaCamRouter.Forms
 
         ReadOnly camApp As App = AppState.RouterApp
         ''' <summary>
-        ''' This is read once, when the module is first used, and never reassigned. Later calls to
-        ''' New do not change this field.
+        ''' This is read from camApp on each use, so it follows later calls to New.
         ''' </summary>
-        ReadOnly activeDrawing As Drawing = camApp.ActiveDrawing
+        ReadOnly Property activeDrawing As Drawing
+            Get
+                Return camApp.ActiveDrawing
+            End Get
+        End Property
         ReadOnly mainWindow As MainForm = My.Forms.MainForm
 
         Public Sub CutAll()
