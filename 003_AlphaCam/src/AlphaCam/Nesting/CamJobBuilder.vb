@@ -160,7 +160,7 @@ Namespace AlphaCam.Nesting
             ' The file name comes from the log text plus a fixed suffix, and the save is made only
             ' when the state is not dirty.
             If Not isDirty Then
-                activeDrawing.SaveAs(IO.Path.Combine(AppState.DataFolder, fileName & StringTable.GetString332()))
+                activeDrawing.SaveAs(IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()))
                 camApp.Run(StringTable.GetString333())
             End If
         End Sub

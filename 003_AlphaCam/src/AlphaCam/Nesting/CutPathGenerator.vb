@@ -668,7 +668,7 @@ Friend Module CutPathGenerator
         ' This resets the current layer so later geometry is not drawn on the sample layer.
         _drawing.SetLayer(Nothing)
         ' After saving, a new drawing is started and screen updates are suspended again.
-        If Not skipSave Then _drawing.SaveAs(AppState.DataFolder & StringTable.GetString12() & fileName & StringTable.GetString332()) : _app.[New]() : DrawingUpdateController.SuspendScreenUpdates(_app)
+        If Not skipSave Then _drawing.SaveAs(AppState.DataFolder & StringTable.GetString12() & TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()) : _app.[New]() : DrawingUpdateController.SuspendScreenUpdates(_app)
     End Sub
 
     Private Function BuildPocketPaths() As AlphaCAMRouter.Paths

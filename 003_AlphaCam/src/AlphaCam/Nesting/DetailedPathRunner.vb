@@ -95,7 +95,7 @@ Namespace AlphaCam.Nesting
             ' stock layer.
             CType(activeDrawing, IDrawing).SetLayer(Nothing)
             If Not skipSave Then
-                CType(activeDrawing, IDrawing).SaveAs(System.IO.Path.Combine(AppState.DataFolder, fileName & StringTable.GetString332()))
+                CType(activeDrawing, IDrawing).SaveAs(System.IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()))
                 CType(routerApp, IAlphaCamApp).Run(StringTable.GetString333())
             End If
         End Sub

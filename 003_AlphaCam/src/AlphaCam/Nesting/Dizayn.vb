@@ -184,7 +184,7 @@ Module ToolpathBuilder2
         If Not skipSave Then
             ' The file is saved as fileName plus a string-table suffix, inside
             ' AppState.DataFolder.
-            camDrawing.SaveAs(IO.Path.Combine(AppState.DataFolder, fileName & StringTable.GetString332()))
+            camDrawing.SaveAs(IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()))
             camApp.Run(StringTable.GetString333())
         End If
     End Sub

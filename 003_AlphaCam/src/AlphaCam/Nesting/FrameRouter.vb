@@ -85,7 +85,7 @@ Module FrameRouter
 
 		' After saving, a router command is run, where PanelRouter calls New.
 		If (Not skipSave) Then
-			camDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, outputName & StringTable.GetString332()))
+			camDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(outputName) & StringTable.GetString332()))
 			camApp.Run(StringTable.GetString333())
 		End If
 	End Sub

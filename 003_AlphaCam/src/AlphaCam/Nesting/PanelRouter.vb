@@ -179,7 +179,7 @@ Module PanelRouter
 		' After saving, a new drawing is started and screen updates are suspended again, as at the
 		' start of RouteGridPaths.
 		If (Not skipSave) Then
-			camDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, outputName & StringTable.GetString332()))
+			camDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(outputName) & StringTable.GetString332()))
 			camApp.[New]()
 			DrawingUpdateController.SuspendScreenUpdates(camApp)
 		End If

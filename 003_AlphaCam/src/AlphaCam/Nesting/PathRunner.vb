@@ -89,7 +89,7 @@ Namespace AlphaCam.Nesting
             CType(activeDrawing, IDrawing).SetLayer(Nothing)
             If Not skipSave Then
                 ' The file name is the log text plus a fixed suffix, saved in AppState.DataFolder.
-                CType(activeDrawing, IDrawing).SaveAs(System.IO.Path.Combine(AppState.DataFolder, fileName & StringTable.GetString332()))
+                CType(activeDrawing, IDrawing).SaveAs(System.IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()))
                 CType(routerApp, IAlphaCamApp).Run(StringTable.GetString333())
             End If
         End Sub

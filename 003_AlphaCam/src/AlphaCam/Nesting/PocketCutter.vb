@@ -208,7 +208,7 @@ Module PocketCutter
         activeDrawing.SetLayer(Nothing)
 
         If Not skipSave Then
-            activeDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, fileName & StringTable.GetString332()))
+            activeDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()))
             cadApp.Run(StringTable.GetString333())
         End If
     End Sub

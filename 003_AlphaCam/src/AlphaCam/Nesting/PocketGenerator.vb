@@ -192,7 +192,7 @@ Friend Module PocketGenerator
         ' Resets the current layer so later geometry does not land on the pocket layer.
         activeDrawing.SetLayer(Nothing)
         If Not skipSave Then
-            activeDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, fileName & StringTable.GetString332()))
+            activeDrawing.SaveAs(System.IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()))
             camApp.Run(StringTable.GetString333())
         End If
     End Sub

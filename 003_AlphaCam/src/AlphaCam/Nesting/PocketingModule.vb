@@ -205,7 +205,7 @@ Module PocketingModule
         activeDrawing.SetLayer(Nothing)
         ' The drawing is saved into the data folder only when the state is not dirty.
         If isDirty = False Then
-            activeDrawing.SaveAs(IO.Path.Combine(AppState.DataFolder, fileName & StringTable.GetString332()))
+            activeDrawing.SaveAs(IO.Path.Combine(AppState.DataFolder, TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332()))
             camApp.Run(StringTable.GetString333())
         End If
 

@@ -196,7 +196,7 @@ Namespace AlphaCamRouter.Forms
 
             If Not keepOpen Then
 
-                activeDrawing.SaveAs(AppState.DataFolder & StringTable.GetString12() & fileName & StringTable.GetString332())
+                activeDrawing.SaveAs(AppState.DataFolder & StringTable.GetString12() & TitleNormalizer.ToSafeFileName(fileName) & StringTable.GetString332())
                 camApp.[New]()
 
                 ' New resets the drawing, so screen updates are suspended again.
