@@ -229,8 +229,8 @@ Module ToolpathGenerator
                 ' With nothing to mill the loop ends, but the stock outline and save below still
                 ' run.
                 If paths.Count <= 0 Then Exit For
-                For Each path1 As AlphaCAMRouter.Path In paths
-                    path1.Selected = True
+                For Each item As AlphaCAMRouter.Path In paths
+                    item.Selected = True
                 Next
 
                 ' Returning here skips the stock outline and save below, unlike the Exit For
@@ -256,8 +256,8 @@ Module ToolpathGenerator
 
         ' The stock outline goes on its own layer. The layer is set back afterwards so later
         ' shapes do not land on it.
-        Dim element2 As AlphaCAMRouter.Layer = drawing.CreateLayer(StringTable.GetString331())
-        drawing.SetLayer(element2)
+        Dim stockLayer As AlphaCAMRouter.Layer = drawing.CreateLayer(StringTable.GetString331())
+        drawing.SetLayer(stockLayer)
         drawing.CreateRectangle(0.0, 0.0, width, length).Color = AlphaCAMRouter.AcamColor.acamLIGHTRED
         drawing.SetLayer(Nothing)
         ' With skipSave the outline is drawn, but neither the save nor the following command runs.
@@ -418,10 +418,10 @@ Module ToolpathGenerator
 
                     Dim clipRect As AlphaCAMRouter.Path = document.CreateRectangle(clearance, lowY, outerWidth - clearance, highY)
                     Dim clippedPaths As AlphaCAMRouter.Paths = document.CreatePathCollection()
-                    For Each path1 As AlphaCAMRouter.Path In hatchPaths
-                        Dim path2 As AlphaCAMRouter.Path = TryCast(appi.Run(StringTable.GetString343(), path1, clipRect, False, False, True, False), AlphaCAMRouter.Path)
-                        If path2 IsNot Nothing Then
-                            clippedPaths.Add(path2)
+                    For Each hatchLine As AlphaCAMRouter.Path In hatchPaths
+                        Dim clippedLine As AlphaCAMRouter.Path = TryCast(appi.Run(StringTable.GetString343(), hatchLine, clipRect, False, False, True, False), AlphaCAMRouter.Path)
+                        If clippedLine IsNot Nothing Then
+                            clippedPaths.Add(clippedLine)
                         End If
                     Next
 
@@ -445,33 +445,33 @@ Module ToolpathGenerator
         ' Machines 4 to 6 have already returned or left pathList empty, so this merge only affects
         ' 0 to 3.
         If form.HandleEnabled.Checked And pathList.Count > 0 Then
-            Dim pc As AlphaCAMRouter.Path = ToolpathBuilder.BuildToolpath(appi, form, NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString344(), StringTable.GetString47())), True)
-            If pc IsNot Nothing Then
-                For Each path1 As AlphaCAMRouter.Path In pathList
-                    If path1 Is Nothing Then
+            Dim entryShape As AlphaCAMRouter.Path = ToolpathBuilder.BuildToolpath(appi, form, NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString344(), StringTable.GetString47())), True)
+            If entryShape IsNot Nothing Then
+                For Each pocketPath As AlphaCAMRouter.Path In pathList
+                    If pocketPath Is Nothing Then
                         Continue For
                     End If
 
-                    path1.Selected = True
+                    pocketPath.Selected = True
                     ' When the merge yields nothing, the path is kept unmerged.
-                    Dim mergedPath As AlphaCAMRouter.Path = TryCast(appi.Run(StringTable.GetString343(), path1, pc, False, True, True, False), AlphaCAMRouter.Path)
-                    resultPaths.Add(If(mergedPath Is Nothing, path1, mergedPath))
+                    Dim mergedPath As AlphaCAMRouter.Path = TryCast(appi.Run(StringTable.GetString343(), pocketPath, entryShape, False, True, True, False), AlphaCAMRouter.Path)
+                    resultPaths.Add(If(mergedPath Is Nothing, pocketPath, mergedPath))
                 Next
 
                 ' The entry shape is only a merge input and is removed afterwards.
-                pc.Delete()
+                entryShape.Delete()
             Else
-                For Each path1 As AlphaCAMRouter.Path In pathList
-                    If path1 Is Nothing Then
+                For Each pocketPath As AlphaCAMRouter.Path In pathList
+                    If pocketPath Is Nothing Then
                         Continue For
                     End If
 
-                    resultPaths.Add(path1)
+                    resultPaths.Add(pocketPath)
                 Next
             End If
         Else
-            For Each path1 As AlphaCAMRouter.Path In pathList
-                resultPaths.Add(path1)
+            For Each pocketPath As AlphaCAMRouter.Path In pathList
+                resultPaths.Add(pocketPath)
             Next
         End If
 
