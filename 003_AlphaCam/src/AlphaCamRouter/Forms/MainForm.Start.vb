@@ -108,7 +108,7 @@ Partial Public Class MainForm
         AddHandler GetSizingGrid.DataError, AddressOf SuppressGridDataError
 
         AddHandler GetRestoreButton.Click, AddressOf OnLaunchClicked
-        AddHandler GetLogButton.Click, AddressOf OpenOptionsDialog
+        AddHandler GetLogButton.Click, AddressOf ShowLogWindow
         AddHandler RefreshTimer.Tick, AddressOf OnMonitorTick
     End Sub
 

@@ -544,9 +544,9 @@ Partial Public Class MainForm
         LoadFileList()
 
     End Sub
-    Private Sub OpenOptionsDialog(ByVal sender As Object, ByVal e As System.EventArgs)
-        Using grKullan As LogForm = New LogForm()
-            grKullan.ShowDialog()
+    Private Sub ShowLogWindow(ByVal sender As Object, ByVal e As System.EventArgs)
+        Using logWindow As LogForm = New LogForm()
+            logWindow.ShowDialog()
         End Using
 
     End Sub
