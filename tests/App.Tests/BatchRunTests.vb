@@ -9,12 +9,12 @@ Public Class BatchRunTests
     ''' size, a tool on the sizing row, no bottom face and no handle.
     ''' </summary>
     Private Shared Sub FillJob(form As MainForm, width As String, length As String, count As String)
-        form.GetMainTabs.SelectedTab = form.GetHomeTab
+        form.MainTabs.SelectedTab = form.HomeTab
         form.ModelSelector.Text = StringTable.GetString284()
         form.PartWidthTextBox.Text = width : form.PartLength.Text = length : form.PartCount.Text = count
         form.PartSide.Text = "50" : form.PartTop.Text = "50" : form.PartBottom.Text = "50"
         form.PlateThickness.Text = "18" : form.PlateWidth.Text = "2100" : form.PlateLength.Text = "2800"
-        form.GetSizingGrid.Rows(0).Cells(StringTable.GetString997()).Value = "Freze_10"
+        form.SizingGrid.Rows(0).Cells(StringTable.GetString997()).Value = "Freze_10"
         form.BottomCleaning.Text = "Freze_10" : form.BottomCleaningSpeed.Text = "3000"
         form.BottomSurface.Checked = False : form.HandleEnabled.Checked = False
     End Sub
@@ -33,7 +33,7 @@ Public Class BatchRunTests
         BoardRepository.SaveBoards(Nothing)
         ProgramHost.OnUi(Sub()
                              ' No plate in the plates file, as the Optimize tab shows.
-                             form.GetMainTabs.SelectedTab = form.GetOptimizeTab
+                             form.MainTabs.SelectedTab = form.OptimizeTab
                              JobStore.ClearJobs(AppState.TempFile)
                              FillJob(form, "600", "800", "2") : form.AddButton.PerformClick()
                              FillJob(form, "400", "500", "1") : form.AddButton.PerformClick()
@@ -68,7 +68,7 @@ Public Class BatchRunTests
         File.Delete(listFile)
         ProgramHost.OnUi(Sub()
                              JobStore.ClearJobs(AppState.TempFile)
-                             form.GetMainTabs.SelectedTab = form.GetHomeTab
+                             form.MainTabs.SelectedTab = form.HomeTab
                              form.OptimizeButton.PerformClick()
                          End Sub)
         Assert.Equal({Messages.Text41}, ProgramHost.Messages)

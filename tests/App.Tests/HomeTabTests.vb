@@ -17,7 +17,7 @@ Public Class HomeTabTests
     Private Sub NewPart(width As String, length As String, count As String, Optional model As String = "")
         JobStore.ClearJobs(AppState.TempFile)
         form.RefreshJobList()
-        form.GetMainTabs.SelectedTab = form.GetHomeTab
+        form.MainTabs.SelectedTab = form.HomeTab
         form.HandleEnabled.Checked = False
         form.BottomSurface.Checked = False
         JobStore.ApplyJobToForm(form, New Dictionary(Of String, String) From {{StringTable.GetString94(), model}})
@@ -171,11 +171,11 @@ Public Class HomeTabTests
         Assert.Equal(SystemColors.Control, ProgramHost.OnUi(Function() form.AddButton.BackColor))
 
         ProgramHost.OnUi(Sub()
-                             form.GetMainTabs.SelectedTab = form.GetSettingsTab
+                             form.MainTabs.SelectedTab = form.SettingsTab
                              form.ClearCustomerItem.PerformClick()
                          End Sub)
         Assert.Equal({"", StringTable.GetString113(), "False", "False"}, ProgramHost.OnUi(Function() {form.PartCount.Text, form.HandleTypeSelector.Text, form.HandleEnabled.Checked.ToString(), form.HandleGroup.Visible.ToString()}))
-        Assert.Same(form.GetHomeTab, ProgramHost.OnUi(Function() form.GetMainTabs.SelectedTab))
+        Assert.Same(form.HomeTab, ProgramHost.OnUi(Function() form.MainTabs.SelectedTab))
     End Sub
 
     <Fact>

@@ -22,10 +22,10 @@ Public Class ModelRoutineTests
         Dim form = ProgramHost.Form
         ProgramHost.OnUi(Sub()
                              ' A model chosen anew rebuilds its rows, as the wave box's last state does not carry over.
-                             form.ModelSelector.SelectedIndex = -1 : form.GetWaveCheck.Checked = False
+                             form.ModelSelector.SelectedIndex = -1 : form.WaveCheck.Checked = False
                              form.ModelSelector.Text = model
-                             form.GetWaveCheck.Checked = waves
-                             form.GetMainTabs.SelectedTab = form.GetHomeTab
+                             form.WaveCheck.Checked = waves
+                             form.MainTabs.SelectedTab = form.HomeTab
                              form.SourceFilePath = If(source, StringTable.GetString8())
                              form.PartWidthTextBox.Text = "600" : form.PartLength.Text = "800" : form.PlateThickness.Text = "18"
                              form.PartSide.Text = "50" : form.PartTop.Text = "50" : form.PartBottom.Text = "50"
@@ -33,7 +33,7 @@ Public Class ModelRoutineTests
                                  Dim r = If(row.Index < rows.Length, rows(row.Index), {StringTable.GetString8(), StringTable.GetString8(), StringTable.GetString8()})
                                  row.SetValues(row.Index < rows.Length, r(0), r(1), StringTable.GetString1158(), r(2), "0", "3000", "5", "1", row.Index = 0)
                              Next
-                             form.GetSizingGrid.Rows(0).SetValues(True, StringTable.GetString256(), "Freze_10", StringTable.GetString1159(), Contour, "0", "3000", "18", "1")
+                             form.SizingGrid.Rows(0).SetValues(True, StringTable.GetString256(), "Freze_10", StringTable.GetString1159(), Contour, "0", "3000", "18", "1")
                              For i = 0 To If(params Is Nothing, -1, params.Length - 1) Step 2
                                  Dim key = params(i)
                                  ' Typed into the value cell of the model's own row.

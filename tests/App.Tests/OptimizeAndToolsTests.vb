@@ -19,9 +19,9 @@ Public Class OptimizeAndToolsTests
     ''' <summary>Selects the Optimize tab afresh, so it reloads its plates, and gives its panel.</summary>
     Private Shared Function ShowOptimizeTab() As CutPlanPanel
         Return ProgramHost.OnUi(Function()
-                                    Form.GetMainTabs.SelectedTab = Form.GetHomeTab
-                                    Form.GetMainTabs.SelectedTab = Form.GetOptimizeTab
-                                    Return Form.GetOptimizeTab.Controls.OfType(Of CutPlanPanel)().Single()
+                                    Form.MainTabs.SelectedTab = Form.HomeTab
+                                    Form.MainTabs.SelectedTab = Form.OptimizeTab
+                                    Return Form.OptimizeTab.Controls.OfType(Of CutPlanPanel)().Single()
                                 End Function)
     End Function
 
@@ -48,7 +48,7 @@ Public Class OptimizeAndToolsTests
     ''' <summary>Clicks a button of the Settings tab, which acts only while the tab is shown.</summary>
     Private Shared Function ClickOnSettingsTab(button As Button) As Action
         Return Sub()
-                   Form.GetMainTabs.SelectedTab = Form.GetSettingsTab
+                   Form.MainTabs.SelectedTab = Form.SettingsTab
                    button.PerformClick()
                End Sub
     End Function
@@ -76,7 +76,7 @@ Public Class OptimizeAndToolsTests
     ''' <summary>No plates file, and the Optimize tab's list read again, for the tests after.</summary>
     Private Shared Sub RemovePlates()
         IO.File.Delete(IO.Path.Combine(AppState.DataFolder, StringTable.GetString184()))
-        ProgramHost.OnUi(Sub() Form.GetOptimizeTab.Controls.OfType(Of CutPlanPanel)().Single().ReloadAll())
+        ProgramHost.OnUi(Sub() Form.OptimizeTab.Controls.OfType(Of CutPlanPanel)().Single().ReloadAll())
     End Sub
 
     <Fact>
@@ -87,7 +87,7 @@ Public Class OptimizeAndToolsTests
             Dim published = ProgramHost.OnUi(Function()
                                                   grid.Rows(0).Cells(4).Value = "3"
                                                   grid.Rows(1).Cells(4).Value = "x"
-                                                  Return Form.GetOptimizeTab.Controls.OfType(Of CutPlanPanel)().Single().PublishParts()
+                                                  Return Form.OptimizeTab.Controls.OfType(Of CutPlanPanel)().Single().PublishParts()
                                               End Function)
             Assert.True(published)
             ' A count that is no number counts as 0, "as many as needed".
@@ -98,7 +98,7 @@ Public Class OptimizeAndToolsTests
                                              For Each row As DataGridViewRow In grid.Rows
                                                  row.Cells(0).Value = False
                                              Next
-                                             Return Form.GetOptimizeTab.Controls.OfType(Of CutPlanPanel)().Single().PublishParts()
+                                             Return Form.OptimizeTab.Controls.OfType(Of CutPlanPanel)().Single().PublishParts()
                                          End Function)
             Assert.False(published)
             Assert.Empty(AppState.Sheets)
@@ -175,7 +175,7 @@ Public Class OptimizeAndToolsTests
     Public Sub LogButtonShowsTheEntriesTheProgramWroteNewestLast()
         Dim entry = Guid.NewGuid().ToString("N")
         LogQueue.WriteLogEntry(StringTable.GetString242(), entry, True)
-        Dim viewer = OpenModal(ClickOnSettingsTab(Form.GetLogButton), Function(f) TypeOf f Is LogForm)
+        Dim viewer = OpenModal(ClickOnSettingsTab(Form.LogButton), Function(f) TypeOf f Is LogForm)
         Dim shown = ProgramHost.OnUi(Function() viewer.Controls.OfType(Of TextBox)().Single().Text)
         CloseModal(Sub() viewer.Close())
         Assert.EndsWith(StringTable.GetString242() & ControlChars.Tab & entry, shown.TrimEnd())
@@ -246,7 +246,7 @@ Public Class OptimizeAndToolsTests
 
         ' The file is typed into the dialog's name box and opened, as a user does.
         Dim restore = Sub(chosen As String)
-                          Dim dialog = OpenModal(ClickOnSettingsTab(Form.GetRestoreButton), Function(f) DialogOf(Of OpenFileDialog)(f) IsNot Nothing)
+                          Dim dialog = OpenModal(ClickOnSettingsTab(Form.RestoreButton), Function(f) DialogOf(Of OpenFileDialog)(f) IsNot Nothing)
                           CloseModal(Sub()
                                          Dim part = Function(name As String) GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(DialogOf(Of OpenFileDialog)(dialog))
                                          CType(part("fileNameComboBox"), ComboBox).Text = chosen
@@ -275,7 +275,7 @@ Public Class OptimizeAndToolsTests
         Dim shipped = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, StringTable.CachedString708())
         Assert.True(IO.File.Exists(IO.Path.Combine(shipped, StringTable.CachedString709())))
         Try
-            ProgramHost.OnUi(Sub() Form.GetMainTabs.SelectedTab = Form.GetHelpTab)
+            ProgramHost.OnUi(Sub() Form.MainTabs.SelectedTab = Form.HelpTab)
             ' The listener serves the folder beside the running executable; here that is the test
             ' host, which has none, so the start page is not found.
             Dim request = Net.WebRequest.Create(StringTable.CachedString707() & 12345 & StringTable.GetString1392())
@@ -283,7 +283,7 @@ Public Class OptimizeAndToolsTests
             Dim missing = Assert.Throws(Of Net.WebException)(Function() request.GetResponse())
             Assert.Equal(Net.HttpStatusCode.NotFound, CType(missing.Response, Net.HttpWebResponse).StatusCode)
         Finally
-            ProgramHost.OnUi(Sub() Form.GetMainTabs.SelectedTab = Form.GetHomeTab)
+            ProgramHost.OnUi(Sub() Form.MainTabs.SelectedTab = Form.HomeTab)
         End Try
     End Sub
 
@@ -292,7 +292,7 @@ Public Class OptimizeAndToolsTests
     Public Sub TabWalksTheFieldGroupAndLeavesGridsAlone()
         Dim pressTab = Function(key As Keys) CBool(ProgramHost.CallForm("ProcessCmdKey", New Message(), key))
         ProgramHost.OnUi(Sub()
-                             Form.GetMainTabs.SelectedTab = Form.GetHomeTab
+                             Form.MainTabs.SelectedTab = Form.HomeTab
                              Form.PartWidthTextBox.Select()
                          End Sub)
         Assert.True(pressTab(Keys.Tab))

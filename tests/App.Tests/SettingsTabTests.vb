@@ -59,7 +59,7 @@ Public Class SettingsTabTests
         Assert.Equal(files.OrderBy(Function(f) f), AppState.Aliases.Values.OrderBy(Function(f) f))
         Assert.All(files, Sub(f) Assert.Equal(f, AppState.Aliases(Path.GetFileNameWithoutExtension(f))))
         Dim lists = ProgramHost.OnUi(Function()
-                                         Dim columns = {Form.TeamSettingsGrid, Form.GetSizingGrid}.Select(Function(g) DirectCast(g.Columns(Tool), DataGridViewComboBoxColumn).Items.Cast(Of String)().ToList())
+                                         Dim columns = {Form.TeamSettingsGrid, Form.SizingGrid}.Select(Function(g) DirectCast(g.Columns(Tool), DataGridViewComboBoxColumn).Items.Cast(Of String)().ToList())
                                          Dim combos = {StringTable.GetString1150(), StringTable.GetString1151(), StringTable.GetString1152(), StringTable.GetString1153(), StringTable.GetString1154()}.Select(Function(n) DirectCast(Form.Controls.Find(n, True).Single(), ComboBox).Items.Cast(Of String)().ToList())
                                          Return columns.Concat(combos).ToList()
                                      End Function)
@@ -122,7 +122,7 @@ Public Class SettingsTabTests
         Dim grid = Form.TeamSettingsGrid
         Dim rows = OnToolGrid(Function()
                                   Dim points = ProgramHost.OnUi(Function()
-                                                                    Form.GetMainTabs.SelectedTab = Form.GetHomeTab
+                                                                    Form.MainTabs.SelectedTab = Form.HomeTab
                                                                     grid.CurrentCell = grid.Rows(0).Cells(0)
                                                                     Dim from = grid.GetCellDisplayRectangle(1, 0, False)
                                                                     Dim target = grid.GetCellDisplayRectangle(1, 3, False)
@@ -163,7 +163,7 @@ Public Class SettingsTabTests
         Dim current = ProgramHost.OnUi(Function() grid.CurrentCell)
         Dim visited = OnToolGrid(Function()
                                      ProgramHost.OnUi(Sub()
-                                                          Form.GetMainTabs.SelectedTab = Form.GetHomeTab
+                                                          Form.MainTabs.SelectedTab = Form.HomeTab
                                                           grid.CurrentCell = Cell(0, StringTable.GetString327())
                                                           For Each row As DataGridViewRow In grid.Rows
                                                               row.Cells(Enable).Value = row.Index = 0 OrElse row.Index = 3
@@ -185,13 +185,13 @@ Public Class SettingsTabTests
         Dim grid = Form.ParameterGrid
         Dim rowKeys = Function() ProgramHost.OnUi(Function() grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Convert.ToString(r.Cells(0).Value)).ToList())
         ProgramHost.OnUi(Sub()
-                             Form.GetMainTabs.SelectedTab = Form.GetHomeTab
-                             Form.GetWaveCheck.Checked = False
+                             Form.MainTabs.SelectedTab = Form.HomeTab
+                             Form.WaveCheck.Checked = False
                              Form.ModelSelector.SelectedIndex = -1
                              Form.ModelSelector.Text = StringTable.GetString286()
                          End Sub)
         Dim basic = rowKeys()
-        ProgramHost.OnUi(Sub() Form.GetWaveCheck.Checked = True)
+        ProgramHost.OnUi(Sub() Form.WaveCheck.Checked = True)
         Dim wave = rowKeys()
         Dim tip = ProgramHost.OnUi(Function()
                                        Dim unused = grid.Rows(0).Cells(1).FormattedValue
@@ -204,7 +204,7 @@ Public Class SettingsTabTests
         Dim overlay = ProgramHost.OnUi(Function() {grid.Rows(grid.RowCount - 1).Tag, grid.Controls.Find(StringTable.GetString1133(), False).Single().Visible})
         ProgramHost.OnUi(Sub()
                              grid.Height = height
-                             Form.GetWaveCheck.Checked = False
+                             Form.WaveCheck.Checked = False
                          End Sub)
         Assert.Equal(StringTable.GetString280(), basic(0))
         Assert.Contains(StringTable.GetString344(), basic)
@@ -225,7 +225,7 @@ Public Class SettingsTabTests
         Dim height = ProgramHost.OnUi(Function() grid.Height)
         ' Düz Kapak, then Oval Kapak, from the list; the grid is made tall enough to show its info row.
         ProgramHost.OnUi(Sub()
-                             Form.GetMainTabs.SelectedTab = Form.GetHomeTab
+                             Form.MainTabs.SelectedTab = Form.HomeTab
                              Form.ModelSelector.SelectedIndex = -1
                              Form.ModelSelector.Text = StringTable.GetString285()
                              Form.ModelSelector.Text = StringTable.GetString297()

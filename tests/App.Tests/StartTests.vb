@@ -14,7 +14,7 @@ Public Class StartTests
         ProgramHost.OnUi(Sub() application.GetType().GetMethod("OnCreateMainForm", flags).Invoke(application, Nothing))
         Assert.Same(form, application.GetType().GetProperty("MainForm", flags).GetValue(application))
         ' The Optimize tab shows the cut plan view that the constructor made.
-        ProgramHost.OnUi(Sub() form.GetMainTabs.SelectedTab = form.GetOptimizeTab)
-        Assert.Equal(1, ProgramHost.OnUi(Function() form.GetOptimizeTab.Controls.OfType(Of CutPlanPanel)().Count()))
+        ProgramHost.OnUi(Sub() form.MainTabs.SelectedTab = form.OptimizeTab)
+        Assert.Equal(1, ProgramHost.OnUi(Function() form.OptimizeTab.Controls.OfType(Of CutPlanPanel)().Count()))
     End Sub
 End Class

@@ -33,7 +33,7 @@ Public Class StringTableTests
             Sub()
                 Assert.Same(form, Application.OpenForms(StringTable.GetString92()))
                 Assert.Same(form.ParameterGrid, ControlFinder.FindControl(Of DataGridView)(form, StringTable.GetString867()))
-                Assert.Same(form.GetMergePlatesCheck, ControlFinder.FindControl(Of CheckBox)(form, StringTable.CachedString745()))
+                Assert.Same(form.MergePlatesCheck, ControlFinder.FindControl(Of CheckBox)(form, StringTable.CachedString745()))
                 Assert.Same(form.PriorityCheckBox, ControlFinder.FindControl(Of CheckBox)(form, StringTable.GetString773()))
             End Sub)
     End Sub

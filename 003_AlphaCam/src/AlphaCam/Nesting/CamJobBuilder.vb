@@ -43,7 +43,7 @@ Namespace AlphaCam.Nesting
 
 
                 ' The team settings grid is always processed before the sizing grid.
-                For Each grid As DataGridView In {mainWindow.TeamSettingsGrid, mainWindow.GetSizingGrid}
+                For Each grid As DataGridView In {mainWindow.TeamSettingsGrid, mainWindow.SizingGrid}
                     For rowIndex As Integer = 0 To grid.Rows.Count - 1
                         Dim toolRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
 

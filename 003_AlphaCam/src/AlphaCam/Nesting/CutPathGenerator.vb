@@ -38,7 +38,7 @@ Friend Module CutPathGenerator
             Dim firstWaves As AlphaCAMRouter.Paths = Nothing
             Dim secondWaves As AlphaCAMRouter.Paths = Nothing
             Dim pocketPaths As AlphaCAMRouter.Paths = Nothing
-            Dim useWaves As Boolean = _form.GetWaveCheck().[Checked]
+            Dim useWaves As Boolean = _form.WaveCheck().[Checked]
             Dim skipTools As Boolean = False
             ' The sample drawing is made only outside a running job and only for the bottom
             ' surface.
@@ -51,7 +51,7 @@ Friend Module CutPathGenerator
             If Not skipTools Then
                 Dim session As ToolpathOperations.CamSession = ToolpathOperations.CreateSession()
                 ToolpathBuilder.ApplyLeadsFromForm(_app, _form)
-                For Each grid As DataGridView In {_form.TeamSettingsGrid, _form.GetSizingGrid()}
+                For Each grid As DataGridView In {_form.TeamSettingsGrid, _form.SizingGrid()}
                     For i As Integer = 0 To grid.Rows.Count - 1
                         Dim row As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, i)
                         If Not row Is Nothing AndAlso row.Enabled Then
@@ -135,7 +135,7 @@ Friend Module CutPathGenerator
         ' Margins below 1e-6 on both axes count as zero.
         Dim noMargin As Boolean = Math.Abs(marginX) < 0.000001 AndAlso Math.Abs(marginY) < 0.000001, minX As Double = If(noMargin, partSide, partSide + marginX), minY As Double = If(noMargin, partBottom, partBottom + marginY), maxX As Double = If(noMargin, partWidth - partSide, partWidth - partSide - marginX), maxY As Double = If(noMargin, partLength - partTop, partLength - partTop - marginY)
         If Not (maxX <= minX) AndAlso Not (maxY <= minY) Then
-            Dim depth As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString964(), StringTable.GetString47())), margin As Double = NumericText.ParseNumber(_form.GetCutTextBox().Text) + NumericText.ParseNumber(_form.PlateThickness.Text), inset As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString965(), StringTable.GetString47())), angle1 As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString872(), StringTable.GetString47())), step1 As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString875(), StringTable.GetString47())), angle2 As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString877(), StringTable.GetString47()))
+            Dim depth As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString964(), StringTable.GetString47())), margin As Double = NumericText.ParseNumber(_form.CutTextBox().Text) + NumericText.ParseNumber(_form.PlateThickness.Text), inset As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString965(), StringTable.GetString47())), angle1 As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString872(), StringTable.GetString47())), step1 As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString875(), StringTable.GetString47())), angle2 As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString877(), StringTable.GetString47()))
             Dim step2 As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString879(), StringTable.GetString47())), leadIn As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString966(), StringTable.GetString47())), leadOut As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString967(), StringTable.GetString47())), rampLength As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString968(), StringTable.GetString47())), rampHeight As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString969(), StringTable.GetString47())), clearance As Double = NumericText.ParseNumber(CamUtilities.LookupGridValue(StringTable.GetString970(), StringTable.GetString47())), angle As Double = If(waveIndex = 1, angle1, angle2), stepY As Double = If(waveIndex = 1, step1, step2)
             ' Depth is the wave period and stepY is the step-over, so either one being zero or
             ' negative would give no usable passes.

@@ -43,7 +43,7 @@ Namespace AlphaCam.Nesting
             Dim session = ToolpathOperations.CreateSession()
             ' All rows of the team settings grid are handled before the sizing grid, so operations
             ' reach the drawing in that order.
-            For Each grid In {form.TeamSettingsGrid, form.GetSizingGrid}
+            For Each grid In {form.TeamSettingsGrid, form.SizingGrid}
                 For rowIndex = 0 To grid.Rows.Count - 1
                     Dim row = CamUtilities.ReadToolRow(grid, rowIndex)
                     If row Is Nothing OrElse Not row.Enabled Then Continue For

@@ -43,7 +43,7 @@ Module ToolpathBuilder2
         Dim session As ToolpathOperations.CamSession = ToolpathOperations.CreateSession()
         ' TeamSettingsGrid rows run before the sizing grid rows, each in row order, and this sets
         ' the order of operations.
-        For Each grid As DataGridView In New DataGridView() {ownerForm.TeamSettingsGrid, ownerForm.GetSizingGrid}
+        For Each grid As DataGridView In New DataGridView() {ownerForm.TeamSettingsGrid, ownerForm.SizingGrid}
             For rowIndex As Integer = 0 To grid.Rows.Count - 1
                 Dim tool As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
                 If tool IsNot Nothing AndAlso tool.Enabled Then

@@ -42,7 +42,7 @@ Module FrameRouter
 		ToolpathBuilder.ApplyLeadsFromForm(camApp, partForm)
 		Dim session As ToolpathOperations.CamSession = ToolpathOperations.CreateSession()
 
-		For Each grid As DataGridView In {partForm.TeamSettingsGrid, partForm.GetSizingGrid}
+		For Each grid As DataGridView In {partForm.TeamSettingsGrid, partForm.SizingGrid}
 			For rowIndex = 0 To grid.Rows.Count - 1
 				Dim settingsRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
 				If ((settingsRow Is Nothing) OrElse (Not settingsRow.Enabled)) Then Continue For

@@ -49,7 +49,7 @@ Module PanelRouter
 
 		' The team grid is processed before the sizing grid, so its operations come first in the
 		' drawing.
-		For Each grid As DataGridView In {partForm.TeamSettingsGrid, partForm.GetSizingGrid}
+		For Each grid As DataGridView In {partForm.TeamSettingsGrid, partForm.SizingGrid}
 			For rowIndex = 0 To grid.Rows.Count - 1
 				Dim settingsRow As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, rowIndex)
 				If ((settingsRow Is Nothing) OrElse (Not settingsRow.Enabled)) Then Continue For

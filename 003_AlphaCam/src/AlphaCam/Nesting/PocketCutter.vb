@@ -40,7 +40,7 @@ Module PocketCutter
         ToolpathBuilder.ApplyLeadsFromForm(cadApp, ownerForm)
         Dim session = ToolpathOperations.CreateSession()
         ' All team settings rows run before sizing rows, so operations are applied in that order.
-        For Each grid As DataGridView In {ownerForm.TeamSettingsGrid, ownerForm.GetSizingGrid}
+        For Each grid As DataGridView In {ownerForm.TeamSettingsGrid, ownerForm.SizingGrid}
             For rowIndex = 0 To grid.Rows.Count - 1
                 Dim toolRow = CamUtilities.ReadToolRow(grid, rowIndex)
                 If toolRow Is Nothing OrElse Not toolRow.Enabled Then Continue For

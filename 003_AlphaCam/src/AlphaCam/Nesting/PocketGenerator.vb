@@ -36,8 +36,8 @@ Friend Module PocketGenerator
         End If
         ToolpathBuilder.ApplyLeadsFromForm(camApp, mainWindow)
         Dim session As ToolpathOperations.CamSession = ToolpathOperations.CreateSession()
-        ' TeamSettingsGrid rows are all processed before GetSizingGrid rows.
-        For Each grid As DataGridView In New DataGridView() {mainWindow.TeamSettingsGrid, mainWindow.GetSizingGrid}
+        ' TeamSettingsGrid rows are all processed before SizingGrid rows.
+        For Each grid As DataGridView In New DataGridView() {mainWindow.TeamSettingsGrid, mainWindow.SizingGrid}
             For k As Integer = 0 To grid.Rows.Count - 1
                 Dim row As CamUtilities.ToolRow = CamUtilities.ReadToolRow(grid, k)
                 If row IsNot Nothing AndAlso row.Enabled Then

@@ -46,7 +46,7 @@ Module PocketingModule
         Dim session As ToolpathOperations.CamSession = ToolpathOperations.CreateSession()
         ' The team settings rows are processed before the sizing rows, which fixes the order in
         ' which operations are added.
-        Dim grids As DataGridView() = {ownerForm.TeamSettingsGrid, ownerForm.GetSizingGrid}
+        Dim grids As DataGridView() = {ownerForm.TeamSettingsGrid, ownerForm.SizingGrid}
 
         For Each grid As DataGridView In grids
             For rowIndex As Integer = 0 To grid.Rows.Count - 1

@@ -139,22 +139,22 @@ Partial Public Class RecordViewerForm
             ' the file exists.
             If Not String.IsNullOrEmpty(svcline) AndAlso IO.File.Exists(svcline) Then
                 RecordFiles.ApplyRecordToForm(form1, kayit)
-                form1.GetMain3DPanel.Visible = True
-                form1.GetViewer3D.Visible = True
-                If form1.GetViewer3D.CoreWebView2 Is Nothing Then
+                form1.Main3DPanel.Visible = True
+                form1.Viewer3D.Visible = True
+                If form1.Viewer3D.CoreWebView2 Is Nothing Then
                     ' WebView2 hazır olduğunda yüklenecek dosya
                     form1.Tag = svcline
                     ' Because this is an Async Sub, the form stays open during this await and
                     ' closes only after initialization returns.
-                    Await WebViewHost.InitializeAsync(form1.GetViewer3D, StringTable.GetString1386())
+                    Await WebViewHost.InitializeAsync(form1.Viewer3D, StringTable.GetString1386())
                 Else
-                    WebViewHost.InjectLocalScript(form1.GetViewer3D, svcline)
+                    WebViewHost.InjectLocalScript(form1.Viewer3D, svcline)
                 End If
                 LogQueue.WriteLogEntry(StringTable.GetString1387(), currentMusteriId, False)
                 Me.Close()
             Else
                 RecordFiles.ApplyRecordToForm(form1, kayit)
-                form1.GetMain3DPanel.Visible = False
+                form1.Main3DPanel.Visible = False
                 Me.Close()
             End If
         Catch ex As Exception

@@ -1046,7 +1046,7 @@ Module ToolpathBuilder
         settings.Clearance = ParseDouble(If(form.HandleEntrySpeed?.Text, StringTable.GetString8()), settings.Clearance)
         settings.CutFeed = ParseDouble(If(form.HandleMillingSpeed?.Text, StringTable.GetString8()), settings.CutFeed)
 
-        Dim cutText As String = If(form.GetCutTextBox()?.Text, StringTable.GetString47())
+        Dim cutText As String = If(form.CutTextBox()?.Text, StringTable.GetString47())
         ' Allowance serves as the material top for toolpath heights: the cut value plus the plate
         ' thickness.
         settings.Allowance = NumericText.ParseNumber(cutText) + NumericText.ParseNumber(thicknessText)

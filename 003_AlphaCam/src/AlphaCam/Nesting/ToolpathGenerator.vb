@@ -69,7 +69,7 @@ Module ToolpathGenerator
             ToolpathBuilder.ApplyLeadsFromForm(appi, form)
             Dim session As ToolpathOperations.CamSession = ToolpathOperations.CreateSession()
 
-            Dim gridViews() As DataGridView = {form.TeamSettingsGrid, form.GetSizingGrid}
+            Dim gridViews() As DataGridView = {form.TeamSettingsGrid, form.SizingGrid}
 
             For Each grid In gridViews
                 For i As Integer = 0 To grid.Rows.Count - 1

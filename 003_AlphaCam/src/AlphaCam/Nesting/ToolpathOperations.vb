@@ -507,13 +507,13 @@ Module ToolpathOperations
     End Function
     Private Function GetTopLevel() As Double
         ' Without a cut box, every level is measured from 0.
-        If My.Forms.MainForm.GetCutTextBox() Is Nothing Then
+        If My.Forms.MainForm.CutTextBox() Is Nothing Then
             Return 0.0
         End If
 
         ' Top is cut plus thickness. For example, cut 2 and thickness 18 give a top of 20, a safe
         ' rapid level of 40 and a rapid down level of 25.
-        Return NumericText.ParseNumber(My.Forms.MainForm.GetCutTextBox().Text) + NumericText.ParseNumber(My.Forms.MainForm.PlateThickness.Text)
+        Return NumericText.ParseNumber(My.Forms.MainForm.CutTextBox().Text) + NumericText.ParseNumber(My.Forms.MainForm.PlateThickness.Text)
     End Function
     Public Function GetSafeRapidLevel() As Single
         Return CSng(GetTopLevel() + 20.0)

@@ -4,42 +4,42 @@ Namespace AlphaCamRouter.Forms
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents GetMergePlatesCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents GetLogButton As System.Windows.Forms.Button
-    Friend WithEvents GetRestoreButton As System.Windows.Forms.Button
-    Friend WithEvents GetCutLabel As System.Windows.Forms.Label
+    Friend WithEvents MergePlatesCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents LogButton As System.Windows.Forms.Button
+    Friend WithEvents RestoreButton As System.Windows.Forms.Button
+    Friend WithEvents CutLabel As System.Windows.Forms.Label
     ''' <summary>
     ''' Starts with a default text from the table, unlike the other settings fields.
     ''' </summary>
-    Friend WithEvents GetCutTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents GetColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents GetColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents GetSizingGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents CutTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SizingGrid As System.Windows.Forms.DataGridView
     ''' <summary>
     ''' Covers nearly the same area as PictureBox1 (152,28 at 143x259 against 152,31 at 143x257) and
     ''' is anchored the same way. When made visible it hides the picture in front of it.
     ''' </summary>
-    Friend WithEvents GetMain3DPanel As System.Windows.Forms.Panel
+    Friend WithEvents Main3DPanel As System.Windows.Forms.Panel
     ''' <summary>
     ''' Starts hidden inside a panel that also starts hidden, so both must be made visible before
     ''' the viewer shows. CreationProperties is Nothing, so it starts with the default WebView2
     ''' environment.
     ''' </summary>
-    Friend WithEvents GetViewer3D As Microsoft.Web.WebView2.WinForms.WebView2
+    Friend WithEvents Viewer3D As Microsoft.Web.WebView2.WinForms.WebView2
     ''' <summary>
     ''' Tab position follows the order pages are added, not their TabIndex: Home is 0, Optimize 1,
     ''' Settings 2, Help 3. SelectedIndex and index-based code must use these positions.
     ''' </summary>
-    Friend WithEvents GetMainTabs As System.Windows.Forms.TabControl
-    Friend WithEvents GetHomeTab As System.Windows.Forms.TabPage
-    Friend WithEvents GetWaveCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents MainTabs As System.Windows.Forms.TabControl
+    Friend WithEvents HomeTab As System.Windows.Forms.TabPage
+    Friend WithEvents WaveCheck As System.Windows.Forms.CheckBox
     ''' <summary>
     ''' No controls are placed on this page here.
     ''' </summary>
-    Friend WithEvents GetOptimizeTab As System.Windows.Forms.TabPage
-    Friend WithEvents GetSettingsTab As System.Windows.Forms.TabPage
-    Friend WithEvents GetHelpTab As System.Windows.Forms.TabPage
-    Friend WithEvents GetHelpViewer As AlphaCam.Nesting.WebPreviewControl
+    Friend WithEvents OptimizeTab As System.Windows.Forms.TabPage
+    Friend WithEvents SettingsTab As System.Windows.Forms.TabPage
+    Friend WithEvents HelpTab As System.Windows.Forms.TabPage
+    Friend WithEvents HelpViewer As AlphaCam.Nesting.WebPreviewControl
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
@@ -113,7 +113,7 @@ Partial Public Class MainForm
         Me.CsvCloseButton = New System.Windows.Forms.Button()
         Me.SmallPartGroupBox = New System.Windows.Forms.GroupBox()
         Me.PriorityCheckBox = New System.Windows.Forms.CheckBox()
-        Me.GetMergePlatesCheck = New System.Windows.Forms.CheckBox()
+        Me.MergePlatesCheck = New System.Windows.Forms.CheckBox()
         Me.MiniLabel = New System.Windows.Forms.Label()
         Me.MiniCount = New System.Windows.Forms.NumericUpDown()
         Me.ExtraSpacingLabel = New System.Windows.Forms.Label()
@@ -123,13 +123,13 @@ Partial Public Class MainForm
         Me.RampLengthLabel = New System.Windows.Forms.Label()
         Me.RampLengthTextBox = New System.Windows.Forms.TextBox()
         Me.SmallPartCheckBox = New System.Windows.Forms.CheckBox()
-        Me.GetLogButton = New System.Windows.Forms.Button()
-        Me.GetRestoreButton = New System.Windows.Forms.Button()
+        Me.LogButton = New System.Windows.Forms.Button()
+        Me.RestoreButton = New System.Windows.Forms.Button()
         Me.GeneralGroupBox = New System.Windows.Forms.GroupBox()
         Me.BackupFrequencyLabel = New System.Windows.Forms.Label()
         Me.BackupFrequencyComboBox = New System.Windows.Forms.ComboBox()
-        Me.GetCutLabel = New System.Windows.Forms.Label()
-        Me.GetCutTextBox = New System.Windows.Forms.TextBox()
+        Me.CutLabel = New System.Windows.Forms.Label()
+        Me.CutTextBox = New System.Windows.Forms.TextBox()
         Me.AlphaWindowCheckBox = New System.Windows.Forms.CheckBox()
         Me.CsvSettingsButton = New System.Windows.Forms.Button()
         Me.SaveSettingsButton = New System.Windows.Forms.Button()
@@ -204,20 +204,20 @@ Partial Public Class MainForm
         Me.HelpToolTip = New System.Windows.Forms.ToolTip(Me._components)
         Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
         Me.ParameterGrid = New System.Windows.Forms.DataGridView()
-        Me.GetColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.GetColumn2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Column2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.DetailLabel14 = New System.Windows.Forms.Label()
         Me.TeamSettingsGrid = New System.Windows.Forms.DataGridView()
-        Me.GetSizingGrid = New System.Windows.Forms.DataGridView()
-        Me.GetMain3DPanel = New System.Windows.Forms.Panel()
-        Me.GetViewer3D = New Microsoft.Web.WebView2.WinForms.WebView2()
-        Me.GetMainTabs = New System.Windows.Forms.TabControl()
-        Me.GetHomeTab = New System.Windows.Forms.TabPage()
-        Me.GetWaveCheck = New System.Windows.Forms.CheckBox()
-        Me.GetOptimizeTab = New System.Windows.Forms.TabPage()
-        Me.GetSettingsTab = New System.Windows.Forms.TabPage()
-        Me.GetHelpTab = New System.Windows.Forms.TabPage()
-        Me.GetHelpViewer = New AlphaCam.Nesting.WebPreviewControl()
+        Me.SizingGrid = New System.Windows.Forms.DataGridView()
+        Me.Main3DPanel = New System.Windows.Forms.Panel()
+        Me.Viewer3D = New Microsoft.Web.WebView2.WinForms.WebView2()
+        Me.MainTabs = New System.Windows.Forms.TabControl()
+        Me.HomeTab = New System.Windows.Forms.TabPage()
+        Me.WaveCheck = New System.Windows.Forms.CheckBox()
+        Me.OptimizeTab = New System.Windows.Forms.TabPage()
+        Me.SettingsTab = New System.Windows.Forms.TabPage()
+        Me.HelpTab = New System.Windows.Forms.TabPage()
+        Me.HelpViewer = New AlphaCam.Nesting.WebPreviewControl()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.BottomGroup.SuspendLayout()
@@ -233,13 +233,13 @@ Partial Public Class MainForm
         Me.CustomerContextMenu.SuspendLayout()
         CType(Me.ParameterGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.TeamSettingsGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.GetSizingGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.GetMain3DPanel.SuspendLayout()
-        CType(Me.GetViewer3D, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.GetMainTabs.SuspendLayout()
-        Me.GetHomeTab.SuspendLayout()
-        Me.GetSettingsTab.SuspendLayout()
-        Me.GetHelpTab.SuspendLayout()
+        CType(Me.SizingGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Main3DPanel.SuspendLayout()
+        CType(Me.Viewer3D, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.MainTabs.SuspendLayout()
+        Me.HomeTab.SuspendLayout()
+        Me.SettingsTab.SuspendLayout()
+        Me.HelpTab.SuspendLayout()
         Me.SuspendLayout()
         '
         'ModelSelector
@@ -805,8 +805,8 @@ Partial Public Class MainForm
         Me.SettingsPanel.BackColor = System.Drawing.SystemColors.ControlDark
         Me.SettingsPanel.Controls.Add(Me.CsvSettingsPanel)
         Me.SettingsPanel.Controls.Add(Me.SmallPartGroupBox)
-        Me.SettingsPanel.Controls.Add(Me.GetLogButton)
-        Me.SettingsPanel.Controls.Add(Me.GetRestoreButton)
+        Me.SettingsPanel.Controls.Add(Me.LogButton)
+        Me.SettingsPanel.Controls.Add(Me.RestoreButton)
         Me.SettingsPanel.Controls.Add(Me.GeneralGroupBox)
         Me.SettingsPanel.Controls.Add(Me.CsvSettingsButton)
         Me.SettingsPanel.Controls.Add(Me.SaveSettingsButton)
@@ -999,7 +999,7 @@ Partial Public Class MainForm
         'SmallPartGroupBox
         '
         Me.SmallPartGroupBox.Controls.Add(Me.PriorityCheckBox)
-        Me.SmallPartGroupBox.Controls.Add(Me.GetMergePlatesCheck)
+        Me.SmallPartGroupBox.Controls.Add(Me.MergePlatesCheck)
         Me.SmallPartGroupBox.Controls.Add(Me.MiniLabel)
         Me.SmallPartGroupBox.Controls.Add(Me.MiniCount)
         Me.SmallPartGroupBox.Controls.Add(Me.ExtraSpacingLabel)
@@ -1029,18 +1029,18 @@ Partial Public Class MainForm
         Me.PriorityCheckBox.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.PriorityCheckBox.UseVisualStyleBackColor = False
         '
-        'GetMergePlatesCheck
+        'MergePlatesCheck
         '
-        Me.GetMergePlatesCheck.BackColor = System.Drawing.Color.Transparent
-        Me.GetMergePlatesCheck.Location = New System.Drawing.Point(17, 20)
-        Me.GetMergePlatesCheck.Name = StringTable.CachedString745()
-        Me.GetMergePlatesCheck.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.GetMergePlatesCheck.Size = New System.Drawing.Size(178, 20)
-        Me.GetMergePlatesCheck.TabIndex = 38
-        Me.GetMergePlatesCheck.Tag = StringTable.GetString1252()
-        Me.GetMergePlatesCheck.Text = StringTable.GetString1254()
-        Me.GetMergePlatesCheck.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.GetMergePlatesCheck.UseVisualStyleBackColor = False
+        Me.MergePlatesCheck.BackColor = System.Drawing.Color.Transparent
+        Me.MergePlatesCheck.Location = New System.Drawing.Point(17, 20)
+        Me.MergePlatesCheck.Name = StringTable.CachedString745()
+        Me.MergePlatesCheck.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.MergePlatesCheck.Size = New System.Drawing.Size(178, 20)
+        Me.MergePlatesCheck.TabIndex = 38
+        Me.MergePlatesCheck.Tag = StringTable.GetString1252()
+        Me.MergePlatesCheck.Text = StringTable.GetString1254()
+        Me.MergePlatesCheck.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.MergePlatesCheck.UseVisualStyleBackColor = False
         '
         'MiniLabel
         '
@@ -1133,31 +1133,31 @@ Partial Public Class MainForm
         Me.SmallPartCheckBox.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.SmallPartCheckBox.UseVisualStyleBackColor = False
         '
-        'GetLogButton
+        'LogButton
         '
-        Me.GetLogButton.Location = New System.Drawing.Point(910, 185)
-        Me.GetLogButton.Name = StringTable.CachedString419()
-        Me.GetLogButton.Size = New System.Drawing.Size(106, 27)
-        Me.GetLogButton.TabIndex = 33
-        Me.GetLogButton.Text = StringTable.GetString31()
-        Me.GetLogButton.UseVisualStyleBackColor = True
+        Me.LogButton.Location = New System.Drawing.Point(910, 185)
+        Me.LogButton.Name = StringTable.CachedString419()
+        Me.LogButton.Size = New System.Drawing.Size(106, 27)
+        Me.LogButton.TabIndex = 33
+        Me.LogButton.Text = StringTable.GetString31()
+        Me.LogButton.UseVisualStyleBackColor = True
         '
-        'GetRestoreButton
+        'RestoreButton
         '
-        Me.GetRestoreButton.Location = New System.Drawing.Point(910, 44)
-        Me.GetRestoreButton.Name = StringTable.GetString1268()
-        Me.GetRestoreButton.Size = New System.Drawing.Size(106, 27)
-        Me.GetRestoreButton.TabIndex = 32
-        Me.GetRestoreButton.Text = StringTable.GetString1269()
-        Me.HelpToolTip.SetToolTip(Me.GetRestoreButton, StringTable.GetString1270())
-        Me.GetRestoreButton.UseVisualStyleBackColor = True
+        Me.RestoreButton.Location = New System.Drawing.Point(910, 44)
+        Me.RestoreButton.Name = StringTable.GetString1268()
+        Me.RestoreButton.Size = New System.Drawing.Size(106, 27)
+        Me.RestoreButton.TabIndex = 32
+        Me.RestoreButton.Text = StringTable.GetString1269()
+        Me.HelpToolTip.SetToolTip(Me.RestoreButton, StringTable.GetString1270())
+        Me.RestoreButton.UseVisualStyleBackColor = True
         '
         'GeneralGroupBox
         '
         Me.GeneralGroupBox.Controls.Add(Me.BackupFrequencyLabel)
         Me.GeneralGroupBox.Controls.Add(Me.BackupFrequencyComboBox)
-        Me.GeneralGroupBox.Controls.Add(Me.GetCutLabel)
-        Me.GeneralGroupBox.Controls.Add(Me.GetCutTextBox)
+        Me.GeneralGroupBox.Controls.Add(Me.CutLabel)
+        Me.GeneralGroupBox.Controls.Add(Me.CutTextBox)
         Me.GeneralGroupBox.Controls.Add(Me.AlphaWindowCheckBox)
         Me.GeneralGroupBox.Location = New System.Drawing.Point(6, 294)
         Me.GeneralGroupBox.Name = StringTable.GetString1271()
@@ -1186,25 +1186,25 @@ Partial Public Class MainForm
         Me.BackupFrequencyComboBox.TabIndex = 1
         Me.BackupFrequencyComboBox.Tag = StringTable.GetString1252()
         '
-        'GetCutLabel
+        'CutLabel
         '
-        Me.GetCutLabel.Location = New System.Drawing.Point(6, 52)
-        Me.GetCutLabel.Name = StringTable.GetString1278()
-        Me.GetCutLabel.Size = New System.Drawing.Size(128, 20)
-        Me.GetCutLabel.TabIndex = 39
-        Me.GetCutLabel.Text = StringTable.GetString1279()
-        Me.GetCutLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.CutLabel.Location = New System.Drawing.Point(6, 52)
+        Me.CutLabel.Name = StringTable.GetString1278()
+        Me.CutLabel.Size = New System.Drawing.Size(128, 20)
+        Me.CutLabel.TabIndex = 39
+        Me.CutLabel.Text = StringTable.GetString1279()
+        Me.CutLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'GetCutTextBox
+        'CutTextBox
         '
-        Me.GetCutTextBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.GetCutTextBox.Location = New System.Drawing.Point(219, 52)
-        Me.GetCutTextBox.Name = StringTable.GetString1280()
-        Me.GetCutTextBox.Size = New System.Drawing.Size(43, 20)
-        Me.GetCutTextBox.TabIndex = 40
-        Me.GetCutTextBox.Tag = StringTable.GetString1252()
-        Me.GetCutTextBox.Text = StringTable.GetString47()
-        Me.GetCutTextBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.CutTextBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.CutTextBox.Location = New System.Drawing.Point(219, 52)
+        Me.CutTextBox.Name = StringTable.GetString1280()
+        Me.CutTextBox.Size = New System.Drawing.Size(43, 20)
+        Me.CutTextBox.TabIndex = 40
+        Me.CutTextBox.Tag = StringTable.GetString1252()
+        Me.CutTextBox.Text = StringTable.GetString47()
+        Me.CutTextBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'AlphaWindowCheckBox
         '
@@ -1910,7 +1910,7 @@ Partial Public Class MainForm
         Me.ParameterGrid.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.ParameterGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.ParameterGrid.ColumnHeadersVisible = False
-        Me.ParameterGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.GetColumn1, Me.GetColumn2})
+        Me.ParameterGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column2})
         Me.ParameterGrid.Location = New System.Drawing.Point(9, 365)
         Me.ParameterGrid.Name = StringTable.GetString867()
         Me.ParameterGrid.RowHeadersVisible = False
@@ -1919,17 +1919,17 @@ Partial Public Class MainForm
         Me.ParameterGrid.TabIndex = 53
         Me.ParameterGrid.Tag = StringTable.GetString1140()
         '
-        'GetColumn1
+        'Column1
         '
-        Me.GetColumn1.HeaderText = StringTable.GetString1364()
-        Me.GetColumn1.Name = StringTable.GetString1131()
-        Me.GetColumn1.Width = 115
+        Me.Column1.HeaderText = StringTable.GetString1364()
+        Me.Column1.Name = StringTable.GetString1131()
+        Me.Column1.Width = 115
         '
-        'GetColumn2
+        'Column2
         '
-        Me.GetColumn2.HeaderText = StringTable.GetString1365()
-        Me.GetColumn2.Name = StringTable.GetString1132()
-        Me.GetColumn2.Width = 40
+        Me.Column2.HeaderText = StringTable.GetString1365()
+        Me.Column2.Name = StringTable.GetString1132()
+        Me.Column2.Width = 40
         '
         'DetailLabel14
         '
@@ -1953,166 +1953,166 @@ Partial Public Class MainForm
         Me.TeamSettingsGrid.TabIndex = 55
         Me.TeamSettingsGrid.Tag = StringTable.GetString1140()
         '
-        'GetSizingGrid
+        'SizingGrid
         '
-        Me.GetSizingGrid.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GetSizingGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.GetSizingGrid.Location = New System.Drawing.Point(300, 298)
-        Me.GetSizingGrid.Name = StringTable.GetString864()
-        Me.GetSizingGrid.Size = New System.Drawing.Size(664, 40)
-        Me.GetSizingGrid.TabIndex = 56
-        Me.GetSizingGrid.Tag = StringTable.GetString1140()
+        Me.SizingGrid.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.SizingGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.SizingGrid.Location = New System.Drawing.Point(300, 298)
+        Me.SizingGrid.Name = StringTable.GetString864()
+        Me.SizingGrid.Size = New System.Drawing.Size(664, 40)
+        Me.SizingGrid.TabIndex = 56
+        Me.SizingGrid.Tag = StringTable.GetString1140()
         '
-        'GetMain3DPanel
+        'Main3DPanel
         '
-        Me.GetMain3DPanel.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.Main3DPanel.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GetMain3DPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.GetMain3DPanel.Controls.Add(Me.GetViewer3D)
-        Me.GetMain3DPanel.Location = New System.Drawing.Point(152, 28)
-        Me.GetMain3DPanel.Name = StringTable.GetString1368()
-        Me.GetMain3DPanel.Size = New System.Drawing.Size(143, 259)
-        Me.GetMain3DPanel.TabIndex = 57
-        Me.GetMain3DPanel.Visible = False
+        Me.Main3DPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Main3DPanel.Controls.Add(Me.Viewer3D)
+        Me.Main3DPanel.Location = New System.Drawing.Point(152, 28)
+        Me.Main3DPanel.Name = StringTable.GetString1368()
+        Me.Main3DPanel.Size = New System.Drawing.Size(143, 259)
+        Me.Main3DPanel.TabIndex = 57
+        Me.Main3DPanel.Visible = False
         '
-        'GetViewer3D
+        'Viewer3D
         '
-        Me.GetViewer3D.AllowExternalDrop = True
-        Me.GetViewer3D.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.Viewer3D.AllowExternalDrop = True
+        Me.Viewer3D.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GetViewer3D.CreationProperties = Nothing
-        Me.GetViewer3D.DefaultBackgroundColor = System.Drawing.Color.White
-        Me.GetViewer3D.Location = New System.Drawing.Point(0, 0)
-        Me.GetViewer3D.Name = StringTable.GetString1369()
-        Me.GetViewer3D.Size = New System.Drawing.Size(141, 257)
-        Me.GetViewer3D.TabIndex = 0
-        Me.GetViewer3D.Visible = False
-        Me.GetViewer3D.ZoomFactor = 1.0R
+        Me.Viewer3D.CreationProperties = Nothing
+        Me.Viewer3D.DefaultBackgroundColor = System.Drawing.Color.White
+        Me.Viewer3D.Location = New System.Drawing.Point(0, 0)
+        Me.Viewer3D.Name = StringTable.GetString1369()
+        Me.Viewer3D.Size = New System.Drawing.Size(141, 257)
+        Me.Viewer3D.TabIndex = 0
+        Me.Viewer3D.Visible = False
+        Me.Viewer3D.ZoomFactor = 1.0R
         '
-        'GetMainTabs
+        'MainTabs
         '
-        Me.GetMainTabs.Controls.Add(Me.GetHomeTab)
-        Me.GetMainTabs.Controls.Add(Me.GetOptimizeTab)
-        Me.GetMainTabs.Controls.Add(Me.GetSettingsTab)
-        Me.GetMainTabs.Controls.Add(Me.GetHelpTab)
-        Me.GetMainTabs.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.GetMainTabs.Location = New System.Drawing.Point(0, 0)
-        Me.GetMainTabs.Name = StringTable.GetString1370()
-        Me.GetMainTabs.SelectedIndex = 0
-        Me.GetMainTabs.Size = New System.Drawing.Size(1054, 641)
-        Me.GetMainTabs.TabIndex = 59
+        Me.MainTabs.Controls.Add(Me.HomeTab)
+        Me.MainTabs.Controls.Add(Me.OptimizeTab)
+        Me.MainTabs.Controls.Add(Me.SettingsTab)
+        Me.MainTabs.Controls.Add(Me.HelpTab)
+        Me.MainTabs.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MainTabs.Location = New System.Drawing.Point(0, 0)
+        Me.MainTabs.Name = StringTable.GetString1370()
+        Me.MainTabs.SelectedIndex = 0
+        Me.MainTabs.Size = New System.Drawing.Size(1054, 641)
+        Me.MainTabs.TabIndex = 59
         '
-        'GetHomeTab
+        'HomeTab
         '
-        Me.GetHomeTab.Controls.Add(Me.GetWaveCheck)
-        Me.GetHomeTab.Controls.Add(Me.ModelLabel)
-        Me.GetHomeTab.Controls.Add(Me.ModelSelector)
-        Me.GetHomeTab.Controls.Add(Me.GroupBox1)
-        Me.GetHomeTab.Controls.Add(Me.CsvFilesComboBox)
-        Me.GetHomeTab.Controls.Add(Me.QuantityLabel)
-        Me.GetHomeTab.Controls.Add(Me.SaveListButton)
-        Me.GetHomeTab.Controls.Add(Me.GetSizingGrid)
-        Me.GetHomeTab.Controls.Add(Me.ListView1)
-        Me.GetHomeTab.Controls.Add(Me.Description)
-        Me.GetHomeTab.Controls.Add(Me.OptimizeButton)
-        Me.GetHomeTab.Controls.Add(Me.GetMain3DPanel)
-        Me.GetHomeTab.Controls.Add(Me.TeamSettingsGrid)
-        Me.GetHomeTab.Controls.Add(Me.AddButton)
-        Me.GetHomeTab.Controls.Add(Me.CustomerOpenButton)
-        Me.GetHomeTab.Controls.Add(Me.PartCount)
-        Me.GetHomeTab.Controls.Add(Me.PartLength)
-        Me.GetHomeTab.Controls.Add(Me.PartWidthTextBox)
-        Me.GetHomeTab.Controls.Add(Me.ParameterGrid)
-        Me.GetHomeTab.Controls.Add(Me.DetailLabel14)
-        Me.GetHomeTab.Controls.Add(Me.SaveCustomerButton)
-        Me.GetHomeTab.Controls.Add(Me.LengthLabel)
-        Me.GetHomeTab.Controls.Add(Me.WidthLabel)
-        Me.GetHomeTab.Controls.Add(Me.CustomerLabel)
-        Me.GetHomeTab.Controls.Add(Me.CustomerSelector)
-        Me.GetHomeTab.Controls.Add(Me.PartSide)
-        Me.GetHomeTab.Controls.Add(Me.DescriptionLabel)
-        Me.GetHomeTab.Controls.Add(Me.EdgeLabel)
-        Me.GetHomeTab.Controls.Add(Me.HandleGroup)
-        Me.GetHomeTab.Controls.Add(Me.PartTop)
-        Me.GetHomeTab.Controls.Add(Me.HandleEnabled)
-        Me.GetHomeTab.Controls.Add(Me.PartBottom)
-        Me.GetHomeTab.Controls.Add(Me.TopLabel)
-        Me.GetHomeTab.Controls.Add(Me.BottomLabel)
-        Me.GetHomeTab.Controls.Add(Me.PictureBox1)
-        Me.GetHomeTab.Controls.Add(Me.TestButton)
-        Me.GetHomeTab.Controls.Add(Me.BottomGroup)
-        Me.GetHomeTab.Controls.Add(Me.BottomSurface)
-        Me.GetHomeTab.Location = New System.Drawing.Point(4, 22)
-        Me.GetHomeTab.Name = StringTable.GetString1371()
-        Me.GetHomeTab.Padding = New System.Windows.Forms.Padding(3)
-        Me.GetHomeTab.Size = New System.Drawing.Size(1046, 615)
-        Me.GetHomeTab.TabIndex = 0
-        Me.GetHomeTab.Text = StringTable.GetString1372()
-        Me.GetHomeTab.UseVisualStyleBackColor = True
+        Me.HomeTab.Controls.Add(Me.WaveCheck)
+        Me.HomeTab.Controls.Add(Me.ModelLabel)
+        Me.HomeTab.Controls.Add(Me.ModelSelector)
+        Me.HomeTab.Controls.Add(Me.GroupBox1)
+        Me.HomeTab.Controls.Add(Me.CsvFilesComboBox)
+        Me.HomeTab.Controls.Add(Me.QuantityLabel)
+        Me.HomeTab.Controls.Add(Me.SaveListButton)
+        Me.HomeTab.Controls.Add(Me.SizingGrid)
+        Me.HomeTab.Controls.Add(Me.ListView1)
+        Me.HomeTab.Controls.Add(Me.Description)
+        Me.HomeTab.Controls.Add(Me.OptimizeButton)
+        Me.HomeTab.Controls.Add(Me.Main3DPanel)
+        Me.HomeTab.Controls.Add(Me.TeamSettingsGrid)
+        Me.HomeTab.Controls.Add(Me.AddButton)
+        Me.HomeTab.Controls.Add(Me.CustomerOpenButton)
+        Me.HomeTab.Controls.Add(Me.PartCount)
+        Me.HomeTab.Controls.Add(Me.PartLength)
+        Me.HomeTab.Controls.Add(Me.PartWidthTextBox)
+        Me.HomeTab.Controls.Add(Me.ParameterGrid)
+        Me.HomeTab.Controls.Add(Me.DetailLabel14)
+        Me.HomeTab.Controls.Add(Me.SaveCustomerButton)
+        Me.HomeTab.Controls.Add(Me.LengthLabel)
+        Me.HomeTab.Controls.Add(Me.WidthLabel)
+        Me.HomeTab.Controls.Add(Me.CustomerLabel)
+        Me.HomeTab.Controls.Add(Me.CustomerSelector)
+        Me.HomeTab.Controls.Add(Me.PartSide)
+        Me.HomeTab.Controls.Add(Me.DescriptionLabel)
+        Me.HomeTab.Controls.Add(Me.EdgeLabel)
+        Me.HomeTab.Controls.Add(Me.HandleGroup)
+        Me.HomeTab.Controls.Add(Me.PartTop)
+        Me.HomeTab.Controls.Add(Me.HandleEnabled)
+        Me.HomeTab.Controls.Add(Me.PartBottom)
+        Me.HomeTab.Controls.Add(Me.TopLabel)
+        Me.HomeTab.Controls.Add(Me.BottomLabel)
+        Me.HomeTab.Controls.Add(Me.PictureBox1)
+        Me.HomeTab.Controls.Add(Me.TestButton)
+        Me.HomeTab.Controls.Add(Me.BottomGroup)
+        Me.HomeTab.Controls.Add(Me.BottomSurface)
+        Me.HomeTab.Location = New System.Drawing.Point(4, 22)
+        Me.HomeTab.Name = StringTable.GetString1371()
+        Me.HomeTab.Padding = New System.Windows.Forms.Padding(3)
+        Me.HomeTab.Size = New System.Drawing.Size(1046, 615)
+        Me.HomeTab.TabIndex = 0
+        Me.HomeTab.Text = StringTable.GetString1372()
+        Me.HomeTab.UseVisualStyleBackColor = True
         '
-        'GetWaveCheck
+        'WaveCheck
         '
-        Me.GetWaveCheck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.GetWaveCheck.BackColor = System.Drawing.Color.Transparent
-        Me.GetWaveCheck.Location = New System.Drawing.Point(132, 338)
-        Me.GetWaveCheck.Name = StringTable.GetString1373()
-        Me.GetWaveCheck.RightToLeft = System.Windows.Forms.RightToLeft.Yes
-        Me.GetWaveCheck.Size = New System.Drawing.Size(62, 21)
-        Me.GetWaveCheck.TabIndex = 58
-        Me.GetWaveCheck.Tag = StringTable.GetString1140()
-        Me.GetWaveCheck.Text = StringTable.GetString1374()
-        Me.GetWaveCheck.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.GetWaveCheck.UseVisualStyleBackColor = False
-        Me.GetWaveCheck.Visible = False
+        Me.WaveCheck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.WaveCheck.BackColor = System.Drawing.Color.Transparent
+        Me.WaveCheck.Location = New System.Drawing.Point(132, 338)
+        Me.WaveCheck.Name = StringTable.GetString1373()
+        Me.WaveCheck.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.WaveCheck.Size = New System.Drawing.Size(62, 21)
+        Me.WaveCheck.TabIndex = 58
+        Me.WaveCheck.Tag = StringTable.GetString1140()
+        Me.WaveCheck.Text = StringTable.GetString1374()
+        Me.WaveCheck.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.WaveCheck.UseVisualStyleBackColor = False
+        Me.WaveCheck.Visible = False
         '
-        'GetOptimizeTab
+        'OptimizeTab
         '
-        Me.GetOptimizeTab.Location = New System.Drawing.Point(4, 22)
-        Me.GetOptimizeTab.Name = StringTable.GetString1375()
-        Me.GetOptimizeTab.Padding = New System.Windows.Forms.Padding(3)
-        Me.GetOptimizeTab.Size = New System.Drawing.Size(1046, 615)
-        Me.GetOptimizeTab.TabIndex = 2
-        Me.GetOptimizeTab.Text = StringTable.CachedString483()
-        Me.GetOptimizeTab.UseVisualStyleBackColor = True
+        Me.OptimizeTab.Location = New System.Drawing.Point(4, 22)
+        Me.OptimizeTab.Name = StringTable.GetString1375()
+        Me.OptimizeTab.Padding = New System.Windows.Forms.Padding(3)
+        Me.OptimizeTab.Size = New System.Drawing.Size(1046, 615)
+        Me.OptimizeTab.TabIndex = 2
+        Me.OptimizeTab.Text = StringTable.CachedString483()
+        Me.OptimizeTab.UseVisualStyleBackColor = True
         '
-        'GetSettingsTab
+        'SettingsTab
         '
-        Me.GetSettingsTab.Controls.Add(Me.SettingsPanel)
-        Me.GetSettingsTab.Location = New System.Drawing.Point(4, 22)
-        Me.GetSettingsTab.Name = StringTable.GetString1376()
-        Me.GetSettingsTab.Padding = New System.Windows.Forms.Padding(3)
-        Me.GetSettingsTab.Size = New System.Drawing.Size(1046, 615)
-        Me.GetSettingsTab.TabIndex = 1
-        Me.GetSettingsTab.Text = StringTable.GetString1236()
-        Me.GetSettingsTab.UseVisualStyleBackColor = True
+        Me.SettingsTab.Controls.Add(Me.SettingsPanel)
+        Me.SettingsTab.Location = New System.Drawing.Point(4, 22)
+        Me.SettingsTab.Name = StringTable.GetString1376()
+        Me.SettingsTab.Padding = New System.Windows.Forms.Padding(3)
+        Me.SettingsTab.Size = New System.Drawing.Size(1046, 615)
+        Me.SettingsTab.TabIndex = 1
+        Me.SettingsTab.Text = StringTable.GetString1236()
+        Me.SettingsTab.UseVisualStyleBackColor = True
         '
-        'GetHelpTab
+        'HelpTab
         '
-        Me.GetHelpTab.Controls.Add(Me.GetHelpViewer)
-        Me.GetHelpTab.Location = New System.Drawing.Point(4, 22)
-        Me.GetHelpTab.Name = StringTable.GetString1377()
-        Me.GetHelpTab.Padding = New System.Windows.Forms.Padding(3)
-        Me.GetHelpTab.Size = New System.Drawing.Size(1046, 615)
-        Me.GetHelpTab.TabIndex = 3
-        Me.GetHelpTab.Text = StringTable.GetString1378()
-        Me.GetHelpTab.UseVisualStyleBackColor = True
+        Me.HelpTab.Controls.Add(Me.HelpViewer)
+        Me.HelpTab.Location = New System.Drawing.Point(4, 22)
+        Me.HelpTab.Name = StringTable.GetString1377()
+        Me.HelpTab.Padding = New System.Windows.Forms.Padding(3)
+        Me.HelpTab.Size = New System.Drawing.Size(1046, 615)
+        Me.HelpTab.TabIndex = 3
+        Me.HelpTab.Text = StringTable.GetString1378()
+        Me.HelpTab.UseVisualStyleBackColor = True
         '
-        'GetHelpViewer
+        'HelpViewer
         '
-        Me.GetHelpViewer.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.GetHelpViewer.Location = New System.Drawing.Point(3, 3)
-        Me.GetHelpViewer.Name = StringTable.GetString1379()
-        Me.GetHelpViewer.Size = New System.Drawing.Size(1040, 609)
-        Me.GetHelpViewer.TabIndex = 0
+        Me.HelpViewer.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.HelpViewer.Location = New System.Drawing.Point(3, 3)
+        Me.HelpViewer.Name = StringTable.GetString1379()
+        Me.HelpViewer.Size = New System.Drawing.Size(1040, 609)
+        Me.HelpViewer.TabIndex = 0
         '
         'MainForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1054, 641)
-        Me.Controls.Add(Me.GetMainTabs)
+        Me.Controls.Add(Me.MainTabs)
         Me.Name = StringTable.GetString92()
         Me.Text = StringTable.CachedString613()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
@@ -2138,14 +2138,14 @@ Partial Public Class MainForm
         Me.CustomerContextMenu.ResumeLayout(False)
         CType(Me.ParameterGrid, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.TeamSettingsGrid, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.GetSizingGrid, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.GetMain3DPanel.ResumeLayout(False)
-        CType(Me.GetViewer3D, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.GetMainTabs.ResumeLayout(False)
-        Me.GetHomeTab.ResumeLayout(False)
-        Me.GetHomeTab.PerformLayout()
-        Me.GetSettingsTab.ResumeLayout(False)
-        Me.GetHelpTab.ResumeLayout(False)
+        CType(Me.SizingGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Main3DPanel.ResumeLayout(False)
+        CType(Me.Viewer3D, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MainTabs.ResumeLayout(False)
+        Me.HomeTab.ResumeLayout(False)
+        Me.HomeTab.PerformLayout()
+        Me.SettingsTab.ResumeLayout(False)
+        Me.HelpTab.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub

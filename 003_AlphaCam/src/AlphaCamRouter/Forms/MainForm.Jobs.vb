@@ -477,20 +477,20 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub OnTabSelectedChanged(ByVal sender As Object, ByVal e As EventArgs)
-        If GetMainTabs.SelectedTab Is GetSettingsTab Then
+        If MainTabs.SelectedTab Is SettingsTab Then
 
             ShowSourcePanel()
-        ElseIf GetMainTabs.SelectedTab Is GetOptimizeTab Then
+        ElseIf MainTabs.SelectedTab Is OptimizeTab Then
             _processingView.Dock = System.Windows.Forms.DockStyle.Fill
             ' Adding the view here moves it into this tab, since a control has only one parent. It
             ' is re-added and reloaded on every visit.
-            GetOptimizeTab.Controls.Add(_processingView)
+            OptimizeTab.Controls.Add(_processingView)
 
             _processingView.ReloadAll()
 
-        ElseIf GetMainTabs.SelectedTab Is GetHelpTab Then
+        ElseIf MainTabs.SelectedTab Is HelpTab Then
 
-            GetHelpViewer.StartInitialization()
+            HelpViewer.StartInitialization()
         End If
     End Sub
 
@@ -498,7 +498,7 @@ Partial Public Class MainForm
         JobStore.ClearForm(Me)
         JobStore.ApplyHandleType(Me, HandleTypeSelector.Text)
         LogQueue.WriteLogEntry(StringTable.GetString242, StringTable.GetString1065, False)
-        GetMainTabs.SelectedTab = GetHomeTab
+        MainTabs.SelectedTab = HomeTab
     End Sub
 
     Private Sub EnableJobButtons(ByVal sender As Object, ByVal e As EventArgs)

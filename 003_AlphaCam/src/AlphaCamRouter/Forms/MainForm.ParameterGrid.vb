@@ -429,7 +429,7 @@ Partial Public Class MainForm
             ' loop below blanks every team row whose value (compared case-insensitively) is no
             ' longer offered. The sizing column is always reduced to the single fixed choice.
             Dim teamColumn As DataGridViewComboBoxColumn = TryCast(TeamSettingsGrid.Columns(StringTable.GetString326()), DataGridViewComboBoxColumn)
-            Dim sizingColumn As DataGridViewComboBoxColumn = TryCast(GetSizingGrid().Columns(StringTable.GetString326()), DataGridViewComboBoxColumn)
+            Dim sizingColumn As DataGridViewComboBoxColumn = TryCast(SizingGrid().Columns(StringTable.GetString326()), DataGridViewComboBoxColumn)
             If teamColumn IsNot Nothing Then
                 teamColumn.Items.Clear()
                 teamColumn.Items.AddRange(optionList.ToArray())
@@ -531,7 +531,7 @@ Partial Public Class MainForm
         Dim key As String = TitleNormalizer.ExpandShortCode(If(ModelSelector.SelectedItem?.ToString(), ModelSelector.Text))
         If key <> StringTable.GetString286() Then
             LoadModelRows(key)
-        ElseIf GetWaveCheck().Checked Then
+        ElseIf WaveCheck().Checked Then
             LoadExtendedRows()
         Else
             LoadBasicRows()

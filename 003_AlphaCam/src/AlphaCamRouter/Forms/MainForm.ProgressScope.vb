@@ -6,18 +6,6 @@ Namespace AlphaCamRouter.Forms
         Inherits Form
 
         Friend WithEvents SettingsGrid As DataGridView
-        Public WithEvents Main3DPanel As Panel
-        Public WithEvents Viewer3D As Microsoft.Web.WebView2.WinForms.WebView2
-        Friend WithEvents Column1 As DataGridViewTextBoxColumn
-        Friend WithEvents Column2 As DataGridViewTextBoxColumn
-        Friend WithEvents MainTabs As TabControl
-        Friend WithEvents HomeTab As TabPage
-        Friend WithEvents SettingsTab As TabPage
-        Friend WithEvents OptimizeTab As TabPage
-        Public WithEvents MergePlatesCheck As CheckBox
-        Public WithEvents CutTextBox As TextBox
-        Friend WithEvents HelpViewer As WebPreviewControl
-        Public WithEvents WaveCheck As CheckBox
 
         ''' <summary>
         ''' Pairs StartProgress, called when the scope is built, with EndProgress on Dispose.

@@ -29,7 +29,7 @@ Partial Public Class MainForm
         _processingView = New CutPlanPanel
         ' Tab and Enter walk the part fields, then the plate, hinge and handle boxes.
         _currentPanel = New FormFocusNavigator(Me)
-        _currentPanel.DefineGroup(GetHomeTab.Name, PartWidthTextBox, PartLength, PartCount, PartSide, PartTop, PartBottom, AddButton)
+        _currentPanel.DefineGroup(HomeTab.Name, PartWidthTextBox, PartLength, PartCount, PartSide, PartTop, PartBottom, AddButton)
         _currentPanel.DefineGroupFromContainer(GroupBox1.Name, GroupBox1)
         _currentPanel.DefineGroupFromContainer(BottomGroup.Name, BottomGroup)
         _currentPanel.DefineGroupFromContainer(HandleGroup.Name, HandleGroup)
@@ -63,7 +63,7 @@ Partial Public Class MainForm
         CustomerSelector.ContextMenuStrip = CustomerContextMenu
         AddHandler DeleteCustomerItem.Click, AddressOf DeleteSelectedCustomer
         AddHandler ClearCustomerItem.Click, AddressOf ShowSettingsTab
-        AddHandler GetMainTabs.SelectedIndexChanged, AddressOf OnTabSelectedChanged
+        AddHandler MainTabs.SelectedIndexChanged, AddressOf OnTabSelectedChanged
         AddHandler CsvSettingsButton.Click, AddressOf LoadSettingsIntoForm
         AddHandler CsvBrowseButton.Click, AddressOf BrowseFolder
         AddHandler CsvSaveButton.Click, AddressOf SaveSettingsFromForm
@@ -76,7 +76,7 @@ Partial Public Class MainForm
         AddHandler BottomSurface.CheckedChanged, Sub() BottomGroup.Visible = BottomSurface.Checked
         AddHandler SmallPartCheckBox.CheckedChanged, AddressOf UpdateOptionControls
         AddHandler ModelSelector.TextChanged, AddressOf OnModelChanged
-        AddHandler GetWaveCheck.CheckedChanged, AddressOf OnSourceChanged
+        AddHandler WaveCheck.CheckedChanged, AddressOf OnSourceChanged
 
         AddHandler ParameterGrid.CellFormatting, AddressOf SetCellToolTip
         AddHandler ParameterGrid.Scroll, AddressOf OnGridScrolled
@@ -101,14 +101,14 @@ Partial Public Class MainForm
         AddHandler TeamSettingsGrid.SortCompare, AddressOf CompareSortValues
         AddHandler TeamSettingsGrid.KeyDown, AddressOf MoveToNextCheckedRow
 
-        AddHandler GetSizingGrid.CurrentCellDirtyStateChanged, AddressOf CommitSecondaryGridEdit
-        AddHandler GetSizingGrid.CellValueChanged, AddressOf ToggleRowReadOnly
-        AddHandler GetSizingGrid.CellPainting, AddressOf PaintDisabledCell
-        AddHandler GetSizingGrid.CellClick, AddressOf OpenComboDropDown
-        AddHandler GetSizingGrid.DataError, AddressOf SuppressGridDataError
+        AddHandler SizingGrid.CurrentCellDirtyStateChanged, AddressOf CommitSecondaryGridEdit
+        AddHandler SizingGrid.CellValueChanged, AddressOf ToggleRowReadOnly
+        AddHandler SizingGrid.CellPainting, AddressOf PaintDisabledCell
+        AddHandler SizingGrid.CellClick, AddressOf OpenComboDropDown
+        AddHandler SizingGrid.DataError, AddressOf SuppressGridDataError
 
-        AddHandler GetRestoreButton.Click, AddressOf OnLaunchClicked
-        AddHandler GetLogButton.Click, AddressOf ShowLogWindow
+        AddHandler RestoreButton.Click, AddressOf OnLaunchClicked
+        AddHandler LogButton.Click, AddressOf ShowLogWindow
         AddHandler RefreshTimer.Tick, AddressOf OnMonitorTick
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class MainForm
     ''' appear over it.
     ''' </summary>
     Private Sub OnFormShown(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
-        _currentPanel.StartNavigation(GetHomeTab.Name)
+        _currentPanel.StartNavigation(HomeTab.Name)
         EnsureFolderOnLoad(Me, EventArgs.Empty)
         ' The customer folder, which OnLaunchClicked restores from these zips.
         BackupManager.RunScheduledBackup(JobStore.BackupName, BackupFrequencyComboBox.Text)
@@ -177,7 +177,7 @@ Partial Public Class MainForm
 
     Private Sub OnModelChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' Only the model whose rows depend on the wave option offers it.
-        GetWaveCheck.Visible = TitleNormalizer.ExpandShortCode(ModelSelector.Text) = StringTable.GetString286()
+        WaveCheck.Visible = TitleNormalizer.ExpandShortCode(ModelSelector.Text) = StringTable.GetString286()
         ' The grid takes the rows of the model chosen.
         ReloadGridRows()
         RefreshForSelection()

@@ -50,7 +50,7 @@ Partial Public Class MainForm
             ' Her iki grid için licomDat
             ' kodlarını ekle
             Dim cmbSourceColumn1 As DataGridViewComboBoxColumn = TryCast(TeamSettingsGrid.Columns(StringTable.GetString997()), DataGridViewComboBoxColumn)
-            Dim cmbSourceColumn2 As DataGridViewComboBoxColumn = TryCast(GetSizingGrid.Columns(StringTable.GetString997()), DataGridViewComboBoxColumn)
+            Dim cmbSourceColumn2 As DataGridViewComboBoxColumn = TryCast(SizingGrid.Columns(StringTable.GetString997()), DataGridViewComboBoxColumn)
 
             ' Önce mevcut öğeleri temizle
             If cmbSourceColumn1 IsNot Nothing Then cmbSourceColumn1.Items.Clear()
@@ -408,7 +408,7 @@ Partial Public Class MainForm
     End Sub
 
     Public Sub BuildSecondaryGrid()
-        Dim grid As DataGridView = GetSizingGrid
+        Dim grid As DataGridView = SizingGrid
         grid.Columns.Clear()
         grid.AutoGenerateColumns = False
         ' Başlıkları ve header alanlarını gizle
@@ -488,8 +488,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub CommitSecondaryGridEdit(sender As Object, e As EventArgs)
-        If GetSizingGrid.IsCurrentCellDirty Then
-            GetSizingGrid.CommitEdit(DataGridViewDataErrorContexts.Commit)
+        If SizingGrid.IsCurrentCellDirty Then
+            SizingGrid.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End If
         ' Commits the main grid as well, so both grids hold current values whatever the handler is
         ' wired to.
@@ -499,19 +499,19 @@ Partial Public Class MainForm
     End Sub
     Private Sub ToggleRowReadOnly(sender As Object, e As DataGridViewCellEventArgs)
         If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
-            Dim isRfidChecked As Boolean = Convert.ToBoolean(GetSizingGrid.Rows(e.RowIndex).Cells(0).Value)
-            For i As Integer = 1 To GetSizingGrid.ColumnCount - 1
-                GetSizingGrid.Rows(e.RowIndex).Cells(i).ReadOnly = Not isRfidChecked
+            Dim isRfidChecked As Boolean = Convert.ToBoolean(SizingGrid.Rows(e.RowIndex).Cells(0).Value)
+            For i As Integer = 1 To SizingGrid.ColumnCount - 1
+                SizingGrid.Rows(e.RowIndex).Cells(i).ReadOnly = Not isRfidChecked
             Next
-            GetSizingGrid.InvalidateRow(e.RowIndex)
+            SizingGrid.InvalidateRow(e.RowIndex)
         End If
     End Sub
     Private Sub PaintDisabledCell(sender As Object, e As DataGridViewCellPaintingEventArgs)
-        If e.RowIndex >= 0 AndAlso e.ColumnIndex <> 0 AndAlso Not Convert.ToBoolean(GetSizingGrid.Rows(e.RowIndex).Cells(0).Value) Then
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex <> 0 AndAlso Not Convert.ToBoolean(SizingGrid.Rows(e.RowIndex).Cells(0).Value) Then
             Using brush As New SolidBrush(Color.FromArgb(235, 235, 235))
                 e.Graphics.FillRectangle(brush, e.CellBounds)
 
-                Using pen As New Pen(GetSizingGrid.GridColor)
+                Using pen As New Pen(SizingGrid.GridColor)
                     ' Hücre sınırının 1 piksel soluna taşı
                     e.Graphics.DrawRectangle(pen, e.CellBounds.X - 1, e.CellBounds.Y - 1, e.CellBounds.Width, e.CellBounds.Height)
                 End Using
@@ -522,9 +522,9 @@ Partial Public Class MainForm
     End Sub
     ' ComboBox editörünü açmayı sağla
     Private Sub OpenComboDropDown(sender As Object, e As DataGridViewCellEventArgs)
-        If TypeOf GetSizingGrid.Columns(e.ColumnIndex) Is DataGridViewComboBoxColumn AndAlso e.RowIndex >= 0 AndAlso Convert.ToBoolean(GetSizingGrid.Rows(e.RowIndex).Cells(0).Value) Then
-            GetSizingGrid.BeginEdit(True)
-            Dim combo As ComboBox = TryCast(GetSizingGrid.EditingControl, ComboBox)
+        If TypeOf SizingGrid.Columns(e.ColumnIndex) Is DataGridViewComboBoxColumn AndAlso e.RowIndex >= 0 AndAlso Convert.ToBoolean(SizingGrid.Rows(e.RowIndex).Cells(0).Value) Then
+            SizingGrid.BeginEdit(True)
+            Dim combo As ComboBox = TryCast(SizingGrid.EditingControl, ComboBox)
             If combo IsNot Nothing Then
                 combo.DroppedDown = True
             End If

@@ -60,13 +60,13 @@ Partial Public Class MainForm
                     MessageBox.Show(Messages.Text49, Messages.Text14)
                     ' The settings tab is selected before Focus, because a control on a tab page
                     ' that is not shown cannot take focus.
-                    GetMainTabs.SelectedTab = GetSettingsTab
+                    MainTabs.SelectedTab = SettingsTab
                     HandleMillingSpeed.Focus()
                     Return False
                 End If
                 If Not NumericText.TryParseNumber(HandleEntrySpeed.Text, uzamaYuzdesi) Then
                     MessageBox.Show(Messages.Text50, Messages.Text14)
-                    GetMainTabs.SelectedTab = GetSettingsTab
+                    MainTabs.SelectedTab = SettingsTab
                     HandleEntrySpeed.Focus()
                     Return False
                 End If
@@ -75,19 +75,19 @@ Partial Public Class MainForm
                 Dim uskalamaAralik As Integer
                 If Not NumericText.TryParseNumber(HandleEntryCut.Text, uskalamaAralik) Then
                     MessageBox.Show(Messages.Text51, Messages.Text14)
-                    GetMainTabs.SelectedTab = GetSettingsTab
+                    MainTabs.SelectedTab = SettingsTab
                     HandleEntryCut.Focus()
                     Return False
                 End If
                 If Not NumericText.TryParseNumber(HandleDrill.Text, maksimumUzama) Then
                     MessageBox.Show(Messages.Text52, Messages.Text14)
-                    GetMainTabs.SelectedTab = GetSettingsTab
+                    MainTabs.SelectedTab = SettingsTab
                     HandleDrill.Focus()
                     Return False
                 End If
                 If Not NumericText.TryParseNumber(HandleClearance.Text, maksimumUzama) Then
                     MessageBox.Show(Messages.Text53, Messages.Text14)
-                    GetMainTabs.SelectedTab = GetSettingsTab
+                    MainTabs.SelectedTab = SettingsTab
                     HandleClearance.Focus()
                     Return False
                 End If
@@ -100,13 +100,13 @@ Partial Public Class MainForm
                 Dim toplamDaralma, maksimumDaralma As Double
                 If Not NumericText.TryParseNumber(BottomMillingSpeed.Text, toplamDaralma) Then
                     MessageBox.Show(Messages.Text54, Messages.Text14)
-                    GetMainTabs.SelectedTab = GetSettingsTab
+                    MainTabs.SelectedTab = SettingsTab
                     BottomMillingSpeed.Focus()
                     Return False
                 End If
                 If Not NumericText.TryParseNumber(BottomHingeDrill.Text, maksimumDaralma) Then
                     MessageBox.Show(Messages.Text55, Messages.Text14)
-                    GetMainTabs.SelectedTab = GetSettingsTab
+                    MainTabs.SelectedTab = SettingsTab
                     BottomHingeDrill.Focus()
                     Return False
                 End If
@@ -255,8 +255,8 @@ Partial Public Class MainForm
 
             ' The plate thickness is the upper limit for each enabled tool row's step value.
             Dim maksimumAralikBoyutu As Double = NumericText.ParseNumber(PlateThickness.Text)
-            For Each dgvToolPath As DataGridView In New DataGridView() {TeamSettingsGrid, GetSizingGrid}
-                Dim toolPathAdi As String = If(dgvToolPath Is TeamSettingsGrid, StringTable.CachedString490(), If(dgvToolPath Is GetSizingGrid, StringTable.GetString256(), StringTable.GetString1103()))
+            For Each dgvToolPath As DataGridView In New DataGridView() {TeamSettingsGrid, SizingGrid}
+                Dim toolPathAdi As String = If(dgvToolPath Is TeamSettingsGrid, StringTable.CachedString490(), If(dgvToolPath Is SizingGrid, StringTable.GetString256(), StringTable.GetString1103()))
                 For rowIndex As Integer = 0 To dgvToolPath.Rows.Count - 1
                     Dim row As DataGridViewRow = dgvToolPath.Rows(rowIndex)
                     ' Only rows whose enable cell is checked are validated. A null enable cell
@@ -306,7 +306,7 @@ Partial Public Class MainForm
         Dim secilenMalzeme As String = kontrolEdilecekCombo.Text.Trim()
         If String.IsNullOrWhiteSpace(secilenMalzeme) OrElse Not AppState.Aliases.ContainsKey(secilenMalzeme) Then
             MessageBox.Show(Messages.Format(Messages.Text66, kutuAdi), Messages.Text14)
-            GetMainTabs.SelectedTab = GetSettingsTab
+            MainTabs.SelectedTab = SettingsTab
             kontrolEdilecekCombo.Focus()
             Return False
         End If

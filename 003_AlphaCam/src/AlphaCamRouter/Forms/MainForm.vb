@@ -173,15 +173,12 @@ Partial Public Class MainForm
     Friend WithEvents SetRefreshTimer As Timer
     Friend WithEvents SetParameterGrid As DataGridView
     Friend WithEvents SetSettingsGrid As DataGridView
-    Friend WithEvents SizingGrid As DataGridView
-    Friend WithEvents RestoreButton As Button
     Friend WithEvents SetMain3DPanel As Panel
     ''' <summary>
     ''' The CoreWebView2 property of a WebView2 control is Nothing until EnsureCoreWebView2Async
     ''' finishes, so navigation or script calls made before that point fail.
     ''' </summary>
     Friend WithEvents SetViewer3D As Microsoft.Web.WebView2.WinForms.WebView2
-    Friend WithEvents LogButton As Button
     Friend WithEvents SortButton As Button
     Friend WithEvents SetColumn1 As DataGridViewTextBoxColumn
     Friend WithEvents SetColumn2 As DataGridViewTextBoxColumn
@@ -189,8 +186,6 @@ Partial Public Class MainForm
     Friend WithEvents SetHomeTab As TabPage
     Friend WithEvents SetSettingsTab As TabPage
     Friend WithEvents OptimizationTabPage As TabPage
-    Friend WithEvents CutLabel As Label
-    Friend WithEvents HelpTab As TabPage
     Friend WithEvents SetHelpViewer As Global.AlphaCam.Nesting.WebPreviewControl
 
 End Class

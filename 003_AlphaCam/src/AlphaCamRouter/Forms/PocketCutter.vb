@@ -51,7 +51,7 @@ Namespace AlphaCamRouter.Forms
             Dim session As ToolpathOperations.CamSession = ToolpathOperations.CreateSession()
 
             ' The team settings grid always runs before the sizing grid.
-            For Each grid As DataGridView In {mainWindow.TeamSettingsGrid, mainWindow.GetSizingGrid}
+            For Each grid As DataGridView In {mainWindow.TeamSettingsGrid, mainWindow.SizingGrid}
 
                 For rowIndex As Integer = 0 To grid.Rows.Count() - 1
 
