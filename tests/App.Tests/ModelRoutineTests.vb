@@ -18,7 +18,7 @@ Public Class ModelRoutineTests
     ''' hinges on the left edge and the first team row as the bottom pocket row on the 12 mm tool.
     ''' With handle, a handle 200 long and 80 deep is centred on the top edge, cut with the 8 mm tool.
     ''' </summary>
-    Friend Shared Function RunModel(model As String, rows As String()(), Optional params As String() = Nothing, Optional handle As Boolean = False, Optional source As String = Nothing, Optional waves As Boolean = False) As (Main As Cam.Drawing, Bottom As Cam.Drawing)
+    Friend Shared Function RunModel(model As String, rows As String()(), Optional params As String() = Nothing, Optional handle As Boolean = False, Optional source As String = Nothing, Optional waves As Boolean = False, Optional hinges As String = "3") As (Main As Cam.Drawing, Bottom As Cam.Drawing)
         Dim form = ProgramHost.Form
         ProgramHost.OnUi(Sub()
                              ' A model chosen anew rebuilds its rows, as the wave box's last state does not carry over.
@@ -43,7 +43,7 @@ Public Class ModelRoutineTests
                                  form.ParameterGrid.EndEdit()
                              Next
                              form.BottomSurface.Checked = True
-                             form.HingeSelector.Text = StringTable.GetString53() : form.HingeCount.Text = "3"
+                             form.HingeSelector.Text = StringTable.GetString53() : form.HingeCount.Text = hinges
                              form.HingeTopGap.Text = "100" : form.HingeBottomGap.Text = "100"
                              form.BottomHinge.Text = "Mentese_35" : form.BottomMilling.Text = "Freze_12"
                              form.BottomMillingSpeed.Text = "2000" : form.LambdaValue.Text = "5"
@@ -136,6 +136,9 @@ Public Class ModelRoutineTests
         Assert.Equal({76.0, 76.0, 524.0, 724.0}, Box(Assert.Single(CutBy(job.Main, 12))))
         Assert.All(CutBy(job.Main, 6).Concat(CutBy(job.Main, 12)), Sub(p) Assert.Equal(13.0F, p.GetMillData().FinalDepth))
         AssertSizingCut(job.Main)
+        ' Fourteen hinges 600 / 13 apart: the last one still lands on 700.
+        Dim hinged = RunModel(StringTable.GetString284(), {({StringTable.GetString345(), "Freze_6", Contour})}, hinges:="14")
+        Assert.Equal(700.0, Math.Round(CutBy(hinged.Bottom, 35).Max(Function(p) p.MinYL), 1))
     End Sub
 
     <Fact>
