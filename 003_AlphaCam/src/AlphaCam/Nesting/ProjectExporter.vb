@@ -192,7 +192,7 @@ Namespace AlphaCam.Nesting
                 MessageBox.Show(Messages.Format(Messages.Text68, StringTable.CachedString617(), ex.Message), Messages.Text01)
             End Try
             ' Runs even when nesting failed, because it sits outside the Try.
-            SaveBottomCleaning()
+            SaveBottomCleaning(currentForm)
         End Sub
 
         ''' <summary>
@@ -232,10 +232,9 @@ Namespace AlphaCam.Nesting
             Return Not String.Equals(value.Trim(), StringTable.GetString183(), StringComparison.OrdinalIgnoreCase)
         End Function
 
-        Private Sub SaveBottomCleaning()
+        Private Sub SaveBottomCleaning(openForm As MainForm)
             ' Errors are shown to the user and not rethrown, so the export still finishes.
             Try
-                Dim openForm As MainForm = Application.OpenForms.OfType(Of MainForm)().FirstOrDefault()
                 Dim sourceFolder As String = openForm.BottomCleaning.Text
                 Dim priority As Double = NumericText.ParseNumber(openForm.BottomCleaningSpeed.Text)
                 NestingService.SaveMillStyle(sourceFolder, priority, StringTable.GetString796())
