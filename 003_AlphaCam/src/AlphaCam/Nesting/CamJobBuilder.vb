@@ -4,11 +4,15 @@ Imports App.Strings
 Namespace AlphaCam.Nesting
     Module CamJobBuilder
         ''' <summary>
-        ''' These fields are read once, when the module is first used; only the active drawing is
-        ''' read again when RunJob creates a new drawing.
+        ''' These fields are read once, when the module is first used. The drawing is read from the
+        ''' application on each use, so it follows RunJob's new drawing.
         ''' </summary>
         Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
-        Private activeDrawing As AlphaCAMRouter.Drawing = camApp.ActiveDrawing
+        Private ReadOnly Property activeDrawing As AlphaCAMRouter.Drawing
+            Get
+                Return camApp.ActiveDrawing
+            End Get
+        End Property
         Private ReadOnly mainWindow As MainForm = My.Forms.MainForm
 
         Private Function ToSingle(value As Double) As Single
@@ -23,7 +27,6 @@ Namespace AlphaCam.Nesting
 
         Public Sub RunJob()
             camApp.[New]()
-            activeDrawing = camApp.ActiveDrawing
             DrawingUpdateController.SuspendScreenUpdates(camApp)
             ' Both path sets are built lazily, at most once per run, and are shared by every tool
             ' row on their layer.

@@ -5,10 +5,13 @@ Namespace AlphaCam.Nesting
 Module ToolpathBuilder2
     Private ReadOnly camApp As AlphaCAMRouter.App = AppState.RouterApp
     ''' <summary>
-    ''' This is captured on first use of the module and reassigned after camApp.New in
-    ''' GenerateAllToolpaths.
+    ''' This is read from camApp on each use, so it follows camApp.New in GenerateAllToolpaths.
     ''' </summary>
-    Private camDrawing As AlphaCAMRouter.Drawing = camApp.ActiveDrawing
+    Private ReadOnly Property camDrawing As AlphaCAMRouter.Drawing
+        Get
+            Return camApp.ActiveDrawing
+        End Get
+    End Property
     Private ReadOnly ownerForm As MainForm = My.Forms.MainForm
 
     Private Function ToSingle(value As Double) As Single
@@ -20,7 +23,6 @@ Module ToolpathBuilder2
     ''' </summary>
     Public Sub GenerateAllToolpaths()
         camApp.[New]()
-        camDrawing = camApp.ActiveDrawing
         DrawingUpdateController.SuspendScreenUpdates(camApp)
 
         Dim slottedPaths As AlphaCAMRouter.Paths = Nothing

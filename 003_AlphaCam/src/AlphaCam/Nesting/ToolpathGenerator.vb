@@ -5,7 +5,11 @@ Imports App.Strings
 Namespace AlphaCam.Nesting
 Module ToolpathGenerator
     Private ReadOnly appi As AlphaCAMRouter.App = AppState.RouterApp
-    Private drawing As AlphaCAMRouter.Drawing = appi.ActiveDrawing
+    Private ReadOnly Property drawing As AlphaCAMRouter.Drawing
+        Get
+            Return appi.ActiveDrawing
+        End Get
+    End Property
     Private ReadOnly form As MainForm = My.Forms.MainForm
     Private Function ToSingle(ByVal f As Double) As Single
         Return CSng(f)
@@ -54,7 +58,6 @@ Module ToolpathGenerator
         Dim klist6 As AlphaCAMRouter.Paths = Nothing
 
         appi.[New]()
-        drawing = appi.ActiveDrawing
         DrawingUpdateController.SuspendScreenUpdates(appi)
 
         Dim skipRows As Boolean = False
