@@ -275,6 +275,14 @@ Public Class OptimizeAndToolsTests
         Dim shipped = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, StringTable.CachedString708())
         Assert.True(IO.File.Exists(IO.Path.Combine(shipped, StringTable.CachedString709())))
         Try
+            ' While another listener holds the port, the visit starts none and ends no program; the
+            ' next visit after it is gone starts the listener.
+            Dim holder As New Net.HttpListener()
+            holder.Prefixes.Add(StringTable.CachedString707() & 12345 & StringTable.CachedString397())
+            holder.Start()
+            ProgramHost.OnUi(Sub() Form.MainTabs.SelectedTab = Form.HelpTab)
+            ProgramHost.OnUi(Sub() Form.MainTabs.SelectedTab = Form.HomeTab)
+            holder.Close()
             ProgramHost.OnUi(Sub() Form.MainTabs.SelectedTab = Form.HelpTab)
             ' The listener serves the folder beside the running executable; here that is the test
             ' host, which has none, so the start page is not found.

@@ -48,7 +48,15 @@ Namespace AlphaCam.Nesting
             If server Is Nothing Then
                 server = New HttpListener()
                 server.Prefixes.Add(StringTable.CachedString707() & serverPort & StringTable.CachedString397())
-                server.Start()
+                Try
+                    server.Start()
+                Catch ex As Win32Exception
+                    ' The port is held already, by another instance or program: the page is asked
+                    ' of that listener, and a later call tries to start this one again.
+                    server.Close()
+                    server = Nothing
+                    Return
+                End Try
                 ' GetContext blocks, so the request loop runs on a pool thread rather than the UI
                 ' thread.
                 Task.Run(Sub() HandleRequests())
