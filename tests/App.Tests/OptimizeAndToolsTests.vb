@@ -275,8 +275,8 @@ Public Class OptimizeAndToolsTests
         Dim shipped = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, StringTable.CachedString708())
         Assert.True(IO.File.Exists(IO.Path.Combine(shipped, StringTable.CachedString709())))
         Try
-            ' While another listener holds the port, the visit starts none and ends no program; the
-            ' next visit after it is gone starts the listener.
+            ' While another listener holds the port, the visit keeps no listener of its own; the
+            ' next visit after it is gone starts one.
             Dim holder As New Net.HttpListener()
             holder.Prefixes.Add(StringTable.CachedString707() & 12345 & StringTable.CachedString397())
             holder.Start()
